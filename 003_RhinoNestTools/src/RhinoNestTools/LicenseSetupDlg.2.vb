@@ -140,6 +140,15 @@ Partial Public Class LicenseSetupDlg
 		End If
 	End Sub
 
+	''' <summary>
+	''' Restores the computer key kept under the local machine when the current user has none.
+	''' </summary>
+	Private Sub DoRecoverFrombackup()
+		If Not GlobalFunction.license.IsEmpty() Then Return
+		Dim backupKey As String = Encryption.Decrypt(Register.LoadOnLM(License.AnimalsPark.Competition))
+		If Not String.IsNullOrEmpty(backupKey) Then GlobalFunction.license.ComputerKey = backupKey
+	End Sub
+
 	Private Sub HideActivationButtons()
         If GlobalFunction.license.IsValid() Then
             ActivateButton.Visible = False

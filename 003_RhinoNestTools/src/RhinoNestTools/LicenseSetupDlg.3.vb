@@ -254,7 +254,7 @@ Partial Public Class LicenseSetupDlg
 
 #Region "Buttons"
 
-  Private Sub OnActivateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnActivateLicense.Click
+  Private Sub OnActivateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActivateButton.Click
     'if already launched
     If Me._activationWorker IsNot Nothing Then
       ' ActivateLicenseWork never reads CancellationPending, so this only sets the flag. The
@@ -279,18 +279,18 @@ Partial Public Class LicenseSetupDlg
   End Sub
 
 
-  Private Sub OnExitButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
+  Private Sub OnExitButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
     Me.Close()
   End Sub
 
-  Private Sub OnBackButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBack.Click
+  Private Sub OnBackButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckButton.Click
     Me.Close()
   End Sub
 
-  Private Sub OnNoOpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNoOp.Click
+  Private Sub OnNoOpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
   End Sub
 
-  Private Sub OnOfflineClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuyName.Click
+  Private Sub OnOfflineClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BuyButton.Click
     Dim InputDlg As New OffLineDlg()
 
     InputDlg.ShowDialog()

@@ -7,24 +7,6 @@ Partial Public Class LicenseSetupDlg
     'Required by the Windows Form Designer
     Private _components As System.ComponentModel.IContainer
 
-    Friend WithEvents _progressBar As DevComponents.DotNetBar.Controls.ProgressBarX
-    Friend WithEvents _messageLabel As DevComponents.DotNetBar.LabelX
-    Friend WithEvents _activationPicture As System.Windows.Forms.PictureBox
-    Friend WithEvents _extraButton As DevComponents.DotNetBar.ButtonX
-    Friend WithEvents _cancelButton As DevComponents.DotNetBar.ButtonX
-    Friend WithEvents _okButton As DevComponents.DotNetBar.ButtonX
-    Friend WithEvents _userInfoPicture As System.Windows.Forms.PictureBox
-    Friend WithEvents _phoneTextBox As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents _countryComboBox As DevComponents.DotNetBar.Controls.ComboBoxEx
-    Friend WithEvents _afItem As DevComponents.Editors.ComboItem
-    Friend WithEvents _emailTextBox As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents _companyTextBox As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents _nameTextBox As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents _rg40Label As DevComponents.DotNetBar.LabelX
-    Friend WithEvents _userLicenseTextBox As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents _productKeyPicture As System.Windows.Forms.PictureBox
-    Friend WithEvents _zooLicenseRadio As System.Windows.Forms.RadioButton
-
     Private WithEvents ActivationPanel As DevComponents.DotNetBar.Controls.GroupPanel
     Private WithEvents BuyButton As DevComponents.DotNetBar.ButtonX
     Private WithEvents ActivateButton As DevComponents.DotNetBar.ButtonX

@@ -5,6 +5,9 @@ Public Enum LicenseProblems
     LicenseExpired
     LicenseInvalidProductKey
     LicenseNeedsToBeActivated
+    FingerPrintProblem
+    DateTimeProblem
+    AlreadyInstalled
 End Enum
 
 Public Class RhinoNestSheet
@@ -12,6 +15,10 @@ Public Class RhinoNestSheet
     End Sub
     Public Sub New(ByVal width As Double, ByVal height As Double)
 
+    End Sub
+    Public Sub New(ByVal origin As PointF, ByVal width As Double, ByVal height As Double)
+        m_min = origin
+        m_max = New PointF(CSng(origin.X + width), CSng(origin.Y + height))
     End Sub
     Public Sub New(ByVal minPt As PointF, ByVal maxPt As PointF)
         m_min = minPt

@@ -1,0 +1,24 @@
+' Stand-in for the host's newer SDK (RhinoCommon), which can't be had here: the host program
+' (stubs/RhinoHost) plays the host and hands its main window and script runner in.
+Namespace Rhino
+
+    Public NotInheritable Class RhinoApp
+        Private Sub New()
+        End Sub
+
+        ''' <summary>The host's main window; set by the host program.</summary>
+        Public Shared Property MainWindowOwner As IWin32Window
+
+        ''' <summary>Runs a command line in the host; set by the host program.</summary>
+        Public Shared Property ScriptRunner As Func(Of String, Boolean)
+
+        Public Shared Function MainWindow() As IWin32Window
+            Return MainWindowOwner
+        End Function
+
+        Public Shared Function RunScript(script As String, echo As Boolean) As Boolean
+            If ScriptRunner Is Nothing Then Return False
+            Return ScriptRunner(script)
+        End Function
+    End Class
+End Namespace
