@@ -5,11 +5,13 @@ Namespace DevComponents.DotNetBar
     Public Enum eButtonColor
         BlueOrb
         Office2007WithBackground
+        OrangeWithBackground
     End Enum
 
     Public Enum eDotNetBarStyle
         Office2007
         StyleManagerControlled
+        Windows7
     End Enum
 
     Public Enum eColorSchemePart
@@ -72,6 +74,7 @@ Namespace DevComponents.DotNetBar
         Inherits Label
         Public ReadOnly Property BackgroundStyle As New ElementStyle
         Public Property WordWrap As Boolean
+        Public Property TextLineAlignment As StringAlignment
 
         Private _textAlignment As StringAlignment
 

@@ -1,5 +1,6 @@
 ' Stand-in for the host's newer SDK (RhinoCommon), which can't be had here: the host program
-' (stubs/RhinoHost) plays the host and hands its main window and script runner in.
+' (stubs/RhinoHost) plays the host and hands its main window and script runner in; the host keeps
+' no real toolbars, it only remembers the toolbar files opened.
 Namespace Rhino
 
     Public NotInheritable Class RhinoApp
@@ -20,5 +21,14 @@ Namespace Rhino
             If ScriptRunner Is Nothing Then Return False
             Return ScriptRunner(script)
         End Function
+
+        Private Shared ReadOnly s_toolbarFiles As New UI.ToolbarFileCollection()
+
+        ''' <summary>The toolbar files the host has open.</summary>
+        Public Shared ReadOnly Property ToolbarFiles As UI.ToolbarFileCollection
+            Get
+                Return s_toolbarFiles
+            End Get
+        End Property
     End Class
 End Namespace

@@ -331,8 +331,8 @@ Namespace RhinoNestGrasshopper
             For Each res As RhinoNestTools.RhinoNestNesting.Result In results
 
                 ' Nesting ids come from icii, which starts at 1, so subtracting 1 gives back the
-                ' index into parts. For example, a result with sheet_ident 3 refers to parts(2).
-                Dim ik1 As Integer = res.sheet_ident - 1
+                ' index into parts. For example, a result with item_ident 3 refers to parts(2).
+                Dim ik1 As Integer = res.item_ident - 1
                 ' A duplicate is transformed so the input geometry in parts is never moved.
                 Dim temp1 As GeometryBase = parts(ik1).Duplicate
                 Dim myrot As Rhino.Geometry.Transform = New Rhino.Geometry.Transform
@@ -373,7 +373,7 @@ Namespace RhinoNestGrasshopper
             ' example, "3" with two placements leaves "1", and the part stays in the list of parts
             ' still to place.
             For Each res1 As RhinoNestTools.RhinoNestNesting.Result In results
-                Dim ik1 As Integer = res1.sheet_ident - 1
+                Dim ik1 As Integer = res1.item_ident - 1
                 Dim temp1 As GeometryBase = obj_listcopy_1(ik1)
                 norrocu = temp1.GetUserString("copy")
                 Dim mynor As Integer = Nothing

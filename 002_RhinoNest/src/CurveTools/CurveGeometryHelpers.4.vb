@@ -425,7 +425,7 @@ Namespace CurveTools
                     Dim rightPart As RMA.OpenNURBS.OnCurve = Nothing
                     Dim splitDone As Boolean = splitSource.Split(startParam, leftPart, rightPart)
 
-                    If rightPart IsNot Nothing Then cutCurves.Add(leftPart)
+                    If leftPart IsNot Nothing Then cutCurves.Add(leftPart)
                     trimInterval.Set(startParam, workCurve.Domain.Max)
                 Else
                     Dim seamMoved As Boolean = workCurve.ChangeClosedCurveSeam(startParam)

@@ -23,6 +23,10 @@ Partial Public Class LicenseInfoControl
     Friend WithEvents LabelFifteen As DevComponents.DotNetBar.LabelX
     Friend WithEvents LabelFourteen As DevComponents.DotNetBar.LabelX
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     Private Sub HandleNoOpEvent(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
@@ -36,7 +40,7 @@ Partial Public Class LicenseInfoControl
         LabelCompany.Text = GlobalFunction.license.Company
         LabelEmail.Text = GlobalFunction.license.Email
         LabelPhone.Text = GlobalFunction.license.Phone
-        LabelCountry.Text = GetCountryName(GlobalFunction.license.Country)
+        LabelCountry.Text = License.GetCountryName(GlobalFunction.license.Country)
         ' Starts empty so that an unmatched problem clears the old status text instead of leaving
         ' it in place.
         Dim str As String = String.Empty

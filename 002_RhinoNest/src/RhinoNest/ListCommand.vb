@@ -4,7 +4,7 @@ Imports RhinoNestTools
 Namespace RhinoNest
 Public Class RhinoNestLicense
     Inherits MRhinoCommand
-    Private m_form As LicenseDlg = Nothing
+    Private m_form As LicenseSetupDlg = Nothing
     Public Overrides Function CommandUUID() As Guid
         Dim rc As New Guid("8e3c7662-d65d-456b-a9f2-c8bfbdffb0f2")
         Return rc

@@ -144,7 +144,7 @@ Public Class RhinoNestNameObjectsByLayerName
                     If optionToggleFilterLayer.Value Then
                         ' InputBox returns an empty string on cancel. An empty answer keeps the
                         ' previous label name.
-                        defaultLayerName = InputBox(CurveGeometryHelpers.GetLocalizedString("Input Layer Name"), CurveGeometryHelpers.GetLocalizedString("Layer"), defaultLayerName)
+                        defaultLayerName = Interaction.InputBox(CurveGeometryHelpers.GetLocalizedString("Input Layer Name"), CurveGeometryHelpers.GetLocalizedString("Layer"), defaultLayerName)
                         If Not String.IsNullOrEmpty(defaultLayerName) Then
                             valueLayerName = defaultLayerName
                         Else

@@ -38,8 +38,8 @@ Namespace RhinoNest
             Return CurveGeometryHelpers.GetLocalizedString("rhinonestOrganizeNesting")
         End Function
         Public Overrides Function RunCommand(ByVal context As IRhinoCommandContext) As IRhinoCommand.result
-            If license.IsValid() = False Then
-                license.ShowActivationDialog()
+            If GlobalFunction.license.IsValid() = False Then
+                GlobalFunction.license.ShowActivationDialog()
                 Return IRhinoCommand.result.failure
             End If
             Dim gOpt As New MRhinoGetOption()
@@ -278,8 +278,8 @@ Namespace RhinoNest
         End Function
 
         Public Overrides Function RunCommand(ByVal context As IRhinoCommandContext) As IRhinoCommand.result
-            If license.IsValid() = False Then
-                license.ShowActivationDialog()
+            If GlobalFunction.license.IsValid() = False Then
+                GlobalFunction.license.ShowActivationDialog()
                 Return IRhinoCommand.result.failure
             End If
             Dim counter As Integer = 0

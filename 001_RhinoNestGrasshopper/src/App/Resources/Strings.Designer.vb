@@ -39,5 +39,32 @@ Namespace App.Resources
                 resourceCulture = value
             End Set
         End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Platinenteil.
+        '''</summary>
+        Friend ReadOnly Property PlatinenteilGroupName() As String
+            Get
+                Return ResourceManager.GetString("PlatinenteilGroupName", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Platinenteil.
+        '''</summary>
+        Friend ReadOnly Property PlatinenteilParamName() As String
+            Get
+                Return ResourceManager.GetString("PlatinenteilParamName", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to RhinoNest.
+        '''</summary>
+        Friend ReadOnly Property RhinoNestTabName() As String
+            Get
+                Return ResourceManager.GetString("RhinoNestTabName", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace
