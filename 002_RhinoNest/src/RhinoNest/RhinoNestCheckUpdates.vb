@@ -9,7 +9,7 @@ Public Class RhinoNestCheckUpdates
     End Sub
 
     Public Overrides Function CommandUUID() As Guid
-        Return New Guid("CGWNESTING15-1111-1111-1111-15111111111B")
+        Return New Guid("C6E15015-1111-1111-1111-15111111111B")
     End Function
 
     ''' <summary>

@@ -172,6 +172,7 @@ Public Class RhinoNestRemapObj
                     ' they keep their position relative to it.
                     For j = 0 To objRefs.Length - 1
                         Dim temp_objref As New MRhinoObjRef(objRefs(j))
+                        If temp_objref.m_uuid = curve_ref.m_uuid Then Continue For
                         obj_ref = RhUtil.RhinoApp().ActiveDoc().TransformObject(temp_objref, xform1, bCopy.Value)
 
                         ' A member that fails to transform is skipped. The rest still move.
@@ -305,6 +306,7 @@ Public Class RhinoNestRemapObj
                         'move objRefs
                         For j = 0 To objRefs.Length - 1
                             Dim temp_objref As New MRhinoObjRef(objRefs(j))
+                            If temp_objref.m_uuid = obj_ref.m_uuid Then Continue For
                             rect_objRef = RhUtil.RhinoApp().ActiveDoc().TransformObject(temp_objref, xform1, bCopy.Value)
 
                             If rect_objRef Is Nothing Then
