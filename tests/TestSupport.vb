@@ -59,3 +59,57 @@ Public Module TestSupport
         End Using
     End Function
 End Module
+
+''' <summary>The host program's stand-in, started once for all tests with the plug-ins beside the tests loaded.</summary>
+Public Module TestHost
+    Private _host As RhinoHost.Host
+    Private ReadOnly _output As New Text.StringBuilder
+
+    Public ReadOnly Property Host As RhinoHost.Host
+        Get
+            If _host Is Nothing Then
+                RMA.Rhino.MRhinoApp.Writer = Sub(text)
+                                                 SyncLock _output
+                                                     _output.Append(text)
+                                                 End SyncLock
+                                             End Sub
+                _host = New RhinoHost.Host(New Form(), True, 0)
+                Dim folder As String = IO.Path.GetDirectoryName(GetType(TestHost).Assembly.Location)
+                _host.LoadPlugIn(IO.Path.Combine(folder, "RhinoNest.dll"))
+                _host.LoadPlugIn(IO.Path.Combine(folder, "RhinoNestGrasshopper.dll"))
+            End If
+            Return _host
+        End Get
+    End Property
+
+    ''' <summary>What the host printed since the last Run or TakeOutput.</summary>
+    Public Function TakeOutput() As String
+        Dim unused As RhinoHost.Host = Host
+        SyncLock _output
+            Dim text As String = _output.ToString()
+            _output.Clear()
+            Return text
+        End SyncLock
+    End Function
+
+    ''' <summary>Runs a command line with the answers to its prompts and returns what it printed.</summary>
+    Public Function Run(line As String, ParamArray answers() As String) As String
+        TakeOutput()
+        Host.Feed(answers)
+        Host.RunLine(line)
+        Return TakeOutput()
+    End Function
+
+    ''' <summary>Opens a drawing made of the given lines (the host's text format) in place of the document.</summary>
+    Public Function OpenDrawing(ParamArray lines() As String) As RMA.Rhino.MRhinoDoc
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "test-drawing.txt")
+        IO.File.WriteAllLines(path, lines)
+        Assert.True(Host.OpenFile(path, True))
+        Return Host.Document
+    End Function
+
+    ''' <summary>The document's object with the given name.</summary>
+    Public Function Named(name As String) As RMA.Rhino.MRhinoObject
+        Return Host.Document.Objects().Single(Function(o) o.Attributes().m_name = name)
+    End Function
+End Module
