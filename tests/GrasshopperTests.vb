@@ -4,8 +4,9 @@ Imports Rhino.Geometry
 Imports RhinoNestGrasshopper
 
 ''' <summary>
-''' Part 001: the components run as a caller joins them on the canvas: inputs set on their
-''' parameters, a solution, the outputs read back. The licence stays refused.
+''' Part 001: the components run from the host's Grasshopper command (inputs answered, the
+''' outputs printed and added to the document), the gated ones and the GH_IO round trip also as a
+''' caller joins them on the canvas. The licence stays refused.
 ''' </summary>
 <Collection("Forms")>
 Public Class GrasshopperTests
@@ -32,63 +33,71 @@ Public Class GrasshopperTests
         Return New PolylineCurve({New Point3d(0, 0, z), New Point3d(size, 0, z), New Point3d(size, size, z), New Point3d(0, size, z), New Point3d(0, 0, z)})
     End Function
 
-    <Fact>
-    Public Sub SheetFromTwoPointsLiesOnTheGroundBetweenThem()
-        Dim sheet As Control_Sheet2Points = Solve(New Control_Sheet2Points(), New Point3d(1200, 600, 3), New Point3d(0, 0, 5))
-        Dim box As Box = Output(Of Box)(sheet, 0).Single()
-        Assert.Equal(New Point3d(0, 0, 0), box.BoundingBox.Min)
-        Assert.Equal(New Point3d(1200, 600, 0), box.BoundingBox.Max)
-    End Sub
+    ''' <summary>
+    ''' Opens the drawing in a host, runs its Grasshopper command with the answers ("{0}", "{1}" ...
+    ''' stand for the drawing's object ids), then List; returns what it printed.
+    ''' </summary>
+    Private Shared Function RunInHost(drawing As String, ParamArray answers As String()) As String
+        Dim printed As New Text.StringBuilder()
+        Dim writer As Action(Of String) = RMA.Rhino.MRhinoApp.Writer
+        RMA.Rhino.MRhinoApp.Writer = Sub(text) printed.Append(text)
+        Try
+            Using main As New Form()
+                Dim host As New RhinoHost.Host(main, False, 0)
+                Dim file As String = IO.Path.GetTempFileName()
+                IO.File.WriteAllText(file, drawing)
+                host.OpenFile(file, True)
+                Dim ids As Object() = host.Document.Objects().Select(Function(o) CObj(o.Attributes().m_uuid.ToString())).ToArray()
+                host.StartReading(New IO.StringReader(String.Join(vbLf, answers.Select(Function(a) String.Format(a, ids))) & vbLf))
+                host.RunLine("Grasshopper")
+                host.RunLine("List")
+            End Using
+        Finally
+            RMA.Rhino.MRhinoApp.Writer = writer
+        End Try
+        Return printed.ToString()
+    End Function
 
     <Fact>
-    Public Sub SheetBySizeStartsAtTheOriginAndRefusesNonPositiveSizes()
-        Dim sheet As Control_SheetBySize = Solve(New Control_SheetBySize(), 1200.0, 600.0)
-        Dim box As Box = Output(Of Box)(sheet, 0).Single()
-        Assert.Equal(New Point3d(0, 0, 0), box.BoundingBox.Min)
-        Assert.Equal(New Point3d(1200, 600, 0), box.BoundingBox.Max)
+    Public Sub SheetBoxesFromTwoPointsASizeAndACurveComeOutAndGoInAsRectangles()
+        For Each printed As String In {RunInHost("", "Control_Sheet2Points", "1200,600,3", "0,0,5", ""), RunInHost("", "Control_SheetBySize", "1200", "600", "")}
+            Assert.Contains("Box 0,0,0 - 1200,600,0  added", printed)
+            Assert.Contains("closed polyline  layer=Default  box=0,0,0 .. 1200,600,0", printed)
+        Next
+        ' Non-positive sizes give no sheet.
+        Assert.Contains("(Box): 0 item(s)", RunInHost("", "Control_SheetBySize", "0", "600", ""))
 
-        Assert.Empty(Output(Of Box)(Solve(New Control_SheetBySize(), 0.0, 600.0), 0))
-        Assert.Empty(Output(Of Box)(Solve(New Control_SheetBySize(), 1200.0, -5.0), 0))
-    End Sub
-
-    <Fact>
-    Public Sub SheetByCurveIsTheCurvesBoundingBox()
-        Dim curve As New PolylineCurve({New Point3d(-50, -20, 0), New Point3d(50, -20, 0), New Point3d(0, 40, 0), New Point3d(-50, -20, 0)})
-        Dim box As Box = Output(Of Box)(Solve(New RhinoNestComponent_SheetByCurve(), curve), 0).Single()
-        Assert.Equal(New Point3d(-50, -20, 0), box.BoundingBox.Min)
-        Assert.Equal(New Point3d(50, 40, 0), box.BoundingBox.Max)
+        Assert.Contains("Box -50,-20,0 - 50,40,0  added", RunInHost("polyline -50,-20,0 50,-20,0 0,40,0 -50,-20,0", "RhinoNestComponent_SheetByCurve", "{0}", ""))
     End Sub
 
     <Fact>
     Public Sub DouglasPeuckerDropsPointsWithinToleranceAndLaysTheResultFlat()
-        Dim bent As New PolylineCurve({New Point3d(0, 0, 5), New Point3d(1, 0.001, 5), New Point3d(2, 0, 5), New Point3d(2, 1, 5)})
-        Dim reduction As RhinoNestComponent_DouglasPeuckerReduction = Solve(New RhinoNestComponent_DouglasPeuckerReduction(), {bent}, 0.01)
-        Dim result As Curve = Output(Of Curve)(reduction, 0).Single()
-        Dim polyline As Polyline = Nothing
-        Assert.True(result.TryGetPolyline(polyline))
-        Assert.Equal({New Point3d(0, 0, 0), New Point3d(2, 0, 0), New Point3d(2, 1, 0)}, polyline.ToArray())
+        Dim printed As String = RunInHost("polyline 0,0,5 1,0.001,5 2,0,5 2,1,5", "RhinoNestComponent_DouglasPeuckerReduction", "all", "0.01", "")
+        Assert.Contains("Open polyline of 3 points: 0,0,0 2,0,0 2,1,0  added", printed)
+        Assert.Contains("polyline  layer=Default  box=0,0,0 .. 2,1,0", printed)
     End Sub
 
     <Fact>
     Public Sub RhinoNestObjectTagsCurvesBrepsAndMeshesUnderTheNestingKeys()
-        Dim box As New BoundingBox(0, 0, 0, 10, 20, 5)
-        Dim items As GeometryBase() = {Square(10, 0), Brep.CreateFromBox(box), Mesh.CreateFromBox(box, 1, 1, 1)}
-        Dim tagger As Control_RhinoNestObject = Solve(New Control_RhinoNestObject(), items, 3, 10, 20, 30)
-
-        Dim tagged As List(Of GeometryBase) = Output(Of GeometryBase)(tagger, 0)
-        Assert.Equal({Rhino.DocObjects.ObjectType.Curve, Rhino.DocObjects.ObjectType.Brep, Rhino.DocObjects.ObjectType.Mesh}, tagged.Select(Function(g) g.ObjectType).ToArray())
+        Dim drawing As String = String.Join(vbLf, "polyline 0,0,0 10,0,0 10,10,0 0,10,0 0,0,0", "box 0,0,0 10,20,5", "mesh 0,0,0 10,20,5")
+        Dim printed As String = RunInHost(drawing, "Control_RhinoNestObject", "all", "3", "10", "20", "30", "")
         ' RhinoNestComponent_Simple reads copies, orientation, priority and criterion under the
         ' hidden strings 2922, 2941, 2964 and 2987: the sheet order and the R, G, B values go there.
-        For Each item As GeometryBase In tagged
-            Assert.Equal("3", item.GetUserString("2922"))
-            Assert.Equal("10", item.GetUserString("2941"))
-            Assert.Equal("20", item.GetUserString("2964"))
-            Assert.Equal("30", item.GetUserString("2987"))
-        Next
+        Const tags As String = "2922=3  2941=10  2964=20  2987=30"
+        Assert.Contains("Closed polyline of 5 points: 0,0,0 10,0,0 10,10,0 0,10,0 0,0,0  " & tags, printed)
+        Assert.Contains("Closed brep of 6 faces, 0,0,0 - 10,20,5  " & tags, printed)
+        Assert.Contains("Mesh of 8 vertices and 12 faces, 0,0,0 - 10,20,5  " & tags, printed)
+        ' The tagged copies go into the document with the tags on their attributes.
+        Assert.Contains("closed polyline  layer=Default  " & tags & "  box=0,0,0 .. 10,10,0", printed)
+        Assert.Contains("brep (6 faces)  layer=Default  " & tags & "  box=0,0,0 .. 10,20,5", printed)
+        Assert.Contains("mesh (12 faces)  layer=Default  " & tags & "  box=0,0,0 .. 10,20,5", printed)
     End Sub
 
     <Fact>
     Public Sub NestingParametersKeepTheirChoiceThroughGhIo()
+        ' The entry clicked in its menu in the host is what it puts out.
+        Assert.Contains("(Integer): 1 item(s)" & vbLf & "  14" & vbLf, RunInHost("", "Control_NestingCriterion", "15", ""))
+
         Dim criterion As New Control_NestingCriterion()
         criterion.ChangeValue(-1)
         Dim criterionChunk As New GH_LooseChunk("Criterion")
@@ -149,36 +158,30 @@ Public Class GrasshopperTests
         Assert.Equal({"License NOT Valid."}, Output(Of String)(license, 0))
     End Sub
 
-    ''' <summary>Double-clicks the component as the canvas does, closes the message it shows and returns its caption.</summary>
-    Private Shared Function DoubleClick(component As GH_Component) As String
-        Dim caption As String = Nothing
-        WhenShown(Of Form)(Sub(box)
-                               caption = box.Text
-                               box.Close()
-                           End Sub)
-        Using canvas As New Grasshopper.GUI.Canvas.GH_Canvas()
-            component.Attributes.RespondToMouseDoubleClick(canvas, New Grasshopper.GUI.GH_CanvasMouseEvent(MouseButtons.Left, PointF.Empty))
-        End Using
-        Return caption
-    End Function
-
     <Fact>
     Public Sub NestingComponentsWaitForTheDoubleClickAndThenStopAtTheLicence()
-        Dim parts As GeometryBase() = {Square(10, 0)}
-        Dim frame As New Box(New BoundingBox(0, 0, 0, 100, 50, 0))
+        Dim drawing As String = "polyline 0,0,0 10,0,0 10,10,0 0,10,0 0,0,0" & vbLf & "polyline 0,0,0 100,0,0 100,50,0 0,50,0 0,0,0"
+        For Each nesting As Tuple(Of String, Integer, String, String) In {
+                Tuple.Create("RhinoNestComponent_Simple", 9, "Warning: 2603", "399"),
+                Tuple.Create("RhinoNestComponent_Simple2", 10, "Error: ERROR: no valid license found. Please load the RhinoNest package.", "Platinenteil")}
+            ' The parts, the sheet's width and height, the frame, the other inputs as they are.
+            Dim answers As New List(Of String) From {nesting.Item1, "{0}", "100", "50", "{1}"}
+            answers.AddRange(Enumerable.Repeat("", nesting.Item2 - 4))
 
-        Dim simple As RhinoNestComponent_Simple = Solve(New RhinoNestComponent_Simple(), parts, 100.0, 50.0, frame, 10, 0, 7, 0.05, 1.0)
-        AssertNoOutput(simple)
-        Assert.Equal({"2603"}, simple.RuntimeMessages(GH_RuntimeMessageLevel.Warning))
-        Assert.Equal("399", DoubleClick(simple))
-        AssertNoOutput(simple)
-        Assert.Empty(simple.RuntimeMessages(GH_RuntimeMessageLevel.Warning))
+            Dim printed As String = RunInHost(drawing, answers.Concat({""}).ToArray())
+            Assert.Contains(nesting.Item3, printed)
+            Assert.DoesNotMatch("\): [1-9]\d* item", printed)
 
-        Dim simple2 As RhinoNestComponent_Simple2 = Solve(New RhinoNestComponent_Simple2(), parts, 100.0, 50.0, frame, 10, 0, 0, 7, 0.05, 1.0)
-        AssertNoOutput(simple2)
-        Assert.Equal({"ERROR: no valid license found. Please load the RhinoNest package."}, simple2.RuntimeMessages(GH_RuntimeMessageLevel.Error))
-        Assert.Equal("Platinenteil", DoubleClick(simple2))
-        AssertNoOutput(simple2)
-        Assert.Empty(simple2.RuntimeMessages(GH_RuntimeMessageLevel.Error))
+            ' The double-click passes the first gate; the licence's message box stops it.
+            Dim caption As String = Nothing
+            WhenShown(Of Form)(Sub(box)
+                                   caption = box.Text
+                                   box.Close()
+                               End Sub)
+            printed = RunInHost(drawing, answers.Concat({"DoubleClick"}).ToArray())
+            Assert.Equal(nesting.Item4, caption)
+            Assert.DoesNotContain(nesting.Item3, printed)
+            Assert.DoesNotMatch("\): [1-9]\d* item", printed)
+        Next
     End Sub
 End Class
