@@ -38,24 +38,9 @@ Public Class GrasshopperTests
     ''' stand for the drawing's object ids), then List; returns what it printed.
     ''' </summary>
     Private Shared Function RunInHost(drawing As String, ParamArray answers As String()) As String
-        Dim printed As New Text.StringBuilder()
-        Dim writer As Action(Of String) = RMA.Rhino.MRhinoApp.Writer
-        RMA.Rhino.MRhinoApp.Writer = Sub(text) printed.Append(text)
-        Try
-            Using main As New Form()
-                Dim host As New RhinoHost.Host(main, False, 0)
-                Dim file As String = IO.Path.GetTempFileName()
-                IO.File.WriteAllText(file, drawing)
-                host.OpenFile(file, True)
-                Dim ids As Object() = host.Document.Objects().Select(Function(o) CObj(o.Attributes().m_uuid.ToString())).ToArray()
-                host.StartReading(New IO.StringReader(String.Join(vbLf, answers.Select(Function(a) String.Format(a, ids))) & vbLf))
-                host.RunLine("Grasshopper")
-                host.RunLine("List")
-            End Using
-        Finally
-            RMA.Rhino.MRhinoApp.Writer = writer
-        End Try
-        Return printed.ToString()
+        OpenDrawing(drawing.Split(ChrW(10)))
+        Dim ids As Object() = Host.Document.Objects().Select(Function(o) CObj(o.Attributes().m_uuid.ToString())).ToArray()
+        Return Run("Grasshopper", answers.Select(Function(a) String.Format(a, ids)).ToArray()) & Run("List")
     End Function
 
     <Fact>
