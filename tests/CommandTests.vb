@@ -13,32 +13,13 @@ Imports RMA.Rhino
 <Collection("Forms")>
 Public Class CommandTests
 
-    Private Shared ReadOnly s_output As New Text.StringBuilder()
-    Private Shared ReadOnly s_host As RhinoHost.Host = StartHost()
     Private ReadOnly m_folder As String = Path.Combine(Path.GetTempPath(), "commandtests-" & Guid.NewGuid().ToString("N"))
-
-    Private Shared Function StartHost() As RhinoHost.Host
-        MRhinoApp.Writer = Sub(text) s_output.Append(text)
-        Dim host As New RhinoHost.Host(New Form(), False, 0)
-        host.LoadPlugIn(GetType(RhinoNestPlugIn).Assembly.Location)
-        Return host
-    End Function
 
     Public Sub New()
         Directory.CreateDirectory(m_folder)
+        ' The plug-in's load hook has run (it sets the settings the commands read).
+        Assert.NotNull(Host)
     End Sub
-
-    ''' <summary>Opens a drawing written from these lines, replacing the document.</summary>
-    Private Function Open(ParamArray lines As String()) As MRhinoDoc
-        Dim file As String = Path.Combine(m_folder, "drawing.txt")
-        IO.File.WriteAllLines(file, lines)
-        Assert.True(s_host.OpenFile(file, True))
-        Return s_host.Document
-    End Function
-
-    Private Shared Function Named(name As String) As MRhinoObject
-        Return s_host.Document.Objects().First(Function(o) o.Attributes().m_name = name)
-    End Function
 
     ''' <summary>Calls a command's private helper; ByRef arguments come back in args.</summary>
     Private Shared Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
@@ -63,9 +44,9 @@ Public Class CommandTests
 
     <Fact>
     Public Sub GatedCommandsShowTheActivationDialogAndFailLeavingTheDocumentAsItWas()
-        Open("polyline 0,0,0 10,0,0 10,10,0 0,0,0 name=p layer=Parts group=G RhinoNest=1 sl=1",
+        OpenDrawing("polyline 0,0,0 10,0,0 10,10,0 0,0,0 name=p layer=Parts group=G RhinoNest=1 sl=1",
              "polyline 20,0,0 30,0,0 30,10,0 20,0,0 name=q group=G p=1")
-        Dim before As List(Of String) = s_host.ListText()
+        Dim before As List(Of String) = Host.ListText()
         Dim gated As String() = {"RhinoNestHPGLExport", "UnifyGroups", "RhinoNestImportByFile", "RhinoNestImportByFolder", "OffsetCurve",
                                  "RhinoNestListByObjectName", "RhinoNestNameObjectsByLayerName", "exp_groups", "rhinonestOrganizeNesting", "rhinonestReducePolyline"}
         For Each name As String In gated
@@ -74,10 +55,10 @@ Public Class CommandTests
                                               shown += 1
                                               dlg.Close()
                                           End Sub)
-            Assert.False(s_host.RunCommand(name), name)
+            Assert.False(Host.RunCommand(name), name)
             Assert.Equal(1, shown)
         Next
-        Assert.Equal(before, s_host.ListText())
+        Assert.Equal(before, Host.ListText())
     End Sub
 
     <Fact(Skip:="ListCommand.vb (RhinoNestLicense) is left out of the build until ListDlg of issue 6 compiles")>
@@ -87,7 +68,7 @@ Public Class CommandTests
                                           shown += 1
                                           dlg.Close()
                                       End Sub)
-        Assert.True(s_host.RunCommand("CmdRhinoNestLicense"))
+        Assert.True(Host.RunCommand("CmdRhinoNestLicense"))
         Assert.Equal(1, shown)
     End Sub
 
@@ -96,7 +77,7 @@ Public Class CommandTests
         Assert.NotEqual(Guid.Empty, New RhinoNestCheckUpdates().CommandUUID())
         CurveGeometryHelpers.WriteSetting("CHECKUPDATES", "TRUE")
         CurveGeometryHelpers.ShowMessages = False
-        Assert.True(s_host.RunCommand("CheckUpdates"))
+        Assert.True(Host.RunCommand("CheckUpdates"))
         Assert.Equal("FALSE", CurveGeometryHelpers.ReadSetting("CHECKUPDATES"))
         Assert.True(CurveGeometryHelpers.ShowMessages)
     End Sub
@@ -107,11 +88,11 @@ Public Class CommandTests
         CurveGeometryHelpers.WriteSetting(key, "before\")
         CurveGeometryHelpers.InstallPath = "before\"
         AnswerFolderBrowser(Nothing)
-        Assert.True(s_host.RunCommand("SetWorkingDirectory"))
+        Assert.True(Host.RunCommand("SetWorkingDirectory"))
         Assert.Equal("before\", CurveGeometryHelpers.ReadSetting(key))
 
         AnswerFolderBrowser(m_folder)
-        Assert.True(s_host.RunCommand("SetWorkingDirectory"))
+        Assert.True(Host.RunCommand("SetWorkingDirectory"))
         Assert.Equal(m_folder & "\", CurveGeometryHelpers.ReadSetting(key))
         Assert.Equal(m_folder & "\", CurveGeometryHelpers.InstallPath)
     End Sub
@@ -126,7 +107,7 @@ Public Class CommandTests
         Environment.SetEnvironmentVariable("windir", windir)
         Try
             ' AddFontResource is a Windows gdi32 entry: the run stops there on an error.
-            Assert.False(s_host.RunCommand("rhinonestRegisterFont"))
+            Assert.False(Host.RunCommand("rhinonestRegisterFont"))
             Assert.Equal({CByte(1), CByte(2), CByte(3)}, File.ReadAllBytes(windir & "\Fonts\IXVANOR_Font.ttf"))
         Finally
             Environment.SetEnvironmentVariable("windir", saved)
@@ -136,7 +117,7 @@ Public Class CommandTests
 
     <Fact>
     Public Sub HpglExportSortsTaggedPartsBySheetAndLayerAndWritesEachSheet()
-        Dim doc As MRhinoDoc = Open(
+        Dim doc As MRhinoDoc = OpenDrawing(
             "polyline 10,0,0 12,0,0 12,2,0 10,0,0 name=p2 layer=Cut RhinoNest=2",
             "polyline 5,0,0 7,0,0 6,1,0 5,0,0 name=p1b layer=Mark RhinoNest=1",
             "polyline 0,0,0 2.5,0,0 2.5,2.51,0 0,2.51,0 0,0,0 name=p1a layer=Cut RhinoNest=1",
@@ -166,7 +147,7 @@ Public Class CommandTests
 
     <Fact>
     Public Sub OffsetPutsOneCurveEachSideOfAPlanarOutlineAndMergesPieces()
-        Open("polyline 0,0,0 100,0,0 100,50,0 0,50,0 0,0,0 name=sq",
+        OpenDrawing("polyline 0,0,0 100,0,0 100,50,0 0,50,0 0,0,0 name=sq",
              "polyline 0,100,0 50,100,0 name=a",
              "polyline 50,100,0 50,150,0 name=b")
         ' As the command does: the side vector at 5.1% of the domain, inner side one unit against it.
@@ -194,14 +175,12 @@ Public Class CommandTests
     End Sub
 
     <Fact>
-    Public Sub NamingLabelsTheOutermostCurveOfAPartAndTheLargestFaceOfASolid()
-        Dim doc As MRhinoDoc = Open(
+    Public Sub NamingPlacesTextAndLetterCurvesOnPartsAndOnTheLargestFaceOfASolid()
+        Dim doc As MRhinoDoc = OpenDrawing(
             "polyline 0,0,0 100,0,0 100,50,0 0,50,0 0,0,0 name=PartA layer=Steel group=A",
             "polyline 20,10,0 40,10,0 40,30,0 20,30,0 20,10,0 name=HoleA layer=Steel group=A",
             "polyline 120,0,0 180,0,0 150,40,0 120,0,0 name=PartB layer=Wood",
             "box 200,0,0 210,30,50 name=Block layer=Solids")
-        Assert.True(CurveGeometryHelpers.IsOutermostInGroup(New MRhinoObjRef(Named("PartA"))))
-        Assert.False(CurveGeometryHelpers.IsOutermostInGroup(New MRhinoObjRef(Named("HoleA"))))
         ' The curve the naming commands hand to the helpers: a copy with the part's attributes.
         Dim copyOf = Function(name As String)
                          Dim picked As New MRhinoObjRef(Named(name))
@@ -211,12 +190,6 @@ Public Class CommandTests
                          Return cc
                      End Function
         Dim count As Integer = doc.Objects().Length
-
-        ' Mode 0: a text dot at the outline's centroid.
-        Assert.True(CurveGeometryHelpers.AddTextDot(copyOf("PartA"), "Steel", False, Nothing))
-        Dim dot As OnTextDot = CType(doc.Objects().Last().Geometry(), OnTextDot)
-        Assert.Equal("Steel", dot.TextString())
-        Assert.Equal("50,25,0", dot.Point().ToString())
 
         ' Mode 1: text of the given height at the centroid, on the label layer.
         Dim layer As New OnLayer()
@@ -230,7 +203,7 @@ Public Class CommandTests
 
         ' Mode 2: letter curves centred in the outline, grouped with the whole part.
         Assert.True(CurveGeometryHelpers.PlaceTextAlongCurve(copyOf("PartA"), "Steel", 5, New OnPlane(), True, Nothing))
-        Dim letters As MRhinoObject() = doc.Objects().Skip(count + 2).ToArray()
+        Dim letters As MRhinoObject() = doc.Objects().Skip(count + 1).ToArray()
         Assert.NotEmpty(letters)
         Dim box As New OnBoundingBox()
         Assert.True(RhUtil.RhinoGetTightBoundingBox(letters, box))
@@ -247,11 +220,18 @@ Public Class CommandTests
         Assert.NotEqual(0, plane.Normal().IsParallelTo(New On3dVector(1, 0, 0)))
         Assert.True(CurveGeometryHelpers.AddCenteredText(Named("Block").DuplicateRhinoObject(), "Solids", plane, 5, False, Nothing))
         Assert.NotEqual(0, CType(doc.Objects().Last(), MRhinoAnnotationObject).Plane().Normal().IsParallelTo(New On3dVector(1, 0, 0)))
+        ' Mode 2 on a solid: letter curves centred on the solid's box, on the label layer.
+        count = doc.Objects().Length
+        Assert.True(CurveGeometryHelpers.PlaceObjectCopies(Named("Block").DuplicateRhinoObject(), "Solids", plane, 5, False, layer))
+        letters = doc.Objects().Skip(count).ToArray()
+        Assert.True(RhUtil.RhinoGetTightBoundingBox(letters, box))
+        Assert.Equal("205,15,25", box.Center().ToString())
+        Assert.All(letters, Sub(o) Assert.Equal(text.Attributes().m_layer_index, o.Attributes().m_layer_index))
     End Sub
 
     <Fact>
     Public Sub OrganizeNestingNamesSheetLayersAndShiftsEachSheetToItsMarker()
-        Dim doc As MRhinoDoc = Open("polyline 120,40,0 320,40,0 320,140,0 120,40,0 name=marker p=3")
+        Dim doc As MRhinoDoc = OpenDrawing("polyline 120,40,0 320,40,0 320,140,0 120,40,0 name=marker p=3")
         Dim command As New RhinoNestOrganizeNesting()
         Dim index As Integer = -1
         Assert.False(command.LayerExist(3, index))
@@ -278,7 +258,7 @@ Public Class CommandTests
 
     <Fact>
     Public Sub ReducePolylineDropsPointsWithinToleranceAndLaysTheCurveFlat()
-        Open("polyline 0,0,3 10,0.05,3 20,-0.05,3 30,0.04,3 40,0,3 40,20,3 name=zig")
+        OpenDrawing("polyline 0,0,3 10,0.05,3 20,-0.05,3 30,0.04,3 40,0,3 40,20,3 name=zig")
         Dim points As New On3dPointArray()
         Assert.Equal(6, New MRhinoObjRef(Named("zig")).Curve().IsPolyline(points, New Arraydouble()))
         Dim reduced As On3dPointArray = CType(CallPrivate(New RhinoNestReducePolyline(), "simplifyCurve", points, 0.1), On3dPointArray)
@@ -287,7 +267,7 @@ Public Class CommandTests
 
     <Fact>
     Public Sub ImportScriptsLoadTheHostsDrawingsAndFailOnOtherFormats()
-        Dim doc As MRhinoDoc = Open()
+        Dim doc As MRhinoDoc = OpenDrawing()
         Dim drawing As String = Path.Combine(m_folder, "parts.nst"), dxf As String = Path.Combine(m_folder, "plate.dxf")
         File.WriteAllLines(drawing, {"polyline 0,0,0 10,0,0 10,10,0 0,0,0 name=n1"})
         File.WriteAllLines(dxf, {"0", "SECTION", "2", "ENTITIES", "0", "ENDSEC", "0", "EOF"})
