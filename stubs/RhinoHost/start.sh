@@ -9,4 +9,6 @@ if ! log=$(dotnet build "$here/RhinoHost.vbproj" -nologo -v quiet 2>&1); then
     exit 1
 fi
 exe="$here/bin/Debug/RhinoHost.exe"
+# Paths joined with backslashes in the plug-ins stay as they are.
+export MONO_IOMAP=all
 if [ -n "$DISPLAY" ]; then exec mono "$exe" "$@"; else exec xvfb-run -a mono "$exe" "$@"; fi
