@@ -6,6 +6,8 @@ Namespace DevComponents.DotNetBar
         BlueOrb
         Office2007WithBackground
         OrangeWithBackground
+        Magenta
+        VistaGlass
     End Enum
 
     Public Enum eDotNetBarStyle

@@ -207,9 +207,10 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Builds one line as "cell;cell;...;" plus a line break. An empty cell has a Nothing value and
+    ''' Builds one record as "cell;cell;...;" plus the backslash that ends a record (the readers split
+    ''' the file at it) and a line break. An empty cell has a Nothing value and
     ''' its ToString throws, so that field and its ";" are left out. For example, "Steel", empty,
-    ''' "100" gives "Steel;100;".
+    ''' "100" gives "Steel;100;\".
     ''' </summary>
     Private Function getCellWithValue(iRows As Integer) As String
 
@@ -228,7 +229,7 @@ Public Class Form1
 
         Next
 
-        Return (value & vbNewLine)
+        Return (value & "\" & vbNewLine)
 
     End Function
 

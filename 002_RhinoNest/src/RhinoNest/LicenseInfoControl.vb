@@ -31,6 +31,15 @@ Partial Public Class LicenseInfoControl
 
     End Sub
 
+    Private Sub ButtonRelease_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRelease.Click
+        Dim frm As New Release
+        frm.ShowDialog()
+    End Sub
+
+    Private Sub ButtonLicenseManager_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLicenseManager.Click
+        GlobalFunction.license.ShowActivationDialog()
+    End Sub
+
     ''' <summary>
     ''' Rewrites the panel from GlobalFunction.license. Call it again after the licence changes; the
     ''' labels are not bound to it.
