@@ -83,23 +83,17 @@ Public Class RasterSheetReleaseTests
 
     <Fact>
     Public Sub RasterAndSheetManagerCommandsShowTheActivationDialogAndFail()
-        Using main As New Form()
-            Dim host As New RhinoHost.Host(main, False, 0)
-            host.LoadPlugIn(GetType(Form1).Assembly.Location)
-            For Each name As String In {"RhinoNestRaster2Vector", "RhinoNestSheetManager"}
-                Dim activationSeen As Boolean = False
-                WhenShown(Of LicenseSetupDlg)(Sub(d)
-                                                  activationSeen = True
-                                                  d.Close()
-                                              End Sub)
-                Assert.False(host.RunCommand(name))
-                Assert.True(activationSeen)
-            Next
-            Assert.Empty(Application.OpenForms.OfType(Of Raster2VectorIXVANORDlg)())
-            Assert.Empty(Application.OpenForms.OfType(Of Form1)())
-        End Using
-        MRhinoApp.MainWindowOwner = Nothing
-        Rhino.RhinoApp.MainWindowOwner = Nothing
+        For Each name As String In {"RhinoNestRaster2Vector", "RhinoNestSheetManager"}
+            Dim activationSeen As Boolean = False
+            WhenShown(Of LicenseSetupDlg)(Sub(d)
+                                              activationSeen = True
+                                              d.Close()
+                                          End Sub)
+            Assert.False(Host.RunCommand(name))
+            Assert.True(activationSeen)
+        Next
+        Assert.Empty(Application.OpenForms.OfType(Of Raster2VectorIXVANORDlg)())
+        Assert.Empty(Application.OpenForms.OfType(Of Form1)())
     End Sub
 
     <Fact>
