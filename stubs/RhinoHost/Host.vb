@@ -10,7 +10,7 @@ Namespace RhinoHost
 
     Public Class Host
         ''' <summary>The commands the host answers itself.</summary>
-        Public Shared ReadOnly OwnCommands() As String = {"Open", "Import", "Save", "List", "Options", "Grasshopper", "Commands", "Exit"}
+        Public Shared ReadOnly OwnCommands() As String = {"Open", "Import", "Save", "List", "Print", "Options", "Grasshopper", "Commands", "Exit"}
 
         Private ReadOnly m_main As Form
         Private ReadOnly m_lines As New BlockingCollection(Of String)()
@@ -297,6 +297,7 @@ Namespace RhinoHost
                 Case "import" : Return OpenCommand(False)
                 Case "save", "saveas" : Return SaveCommand()
                 Case "list" : Return ListCommand()
+                Case "print" : Return PrintCommand()
                 Case "options" : Return OptionsCommand(scripted)
                 Case "grasshopper" : Return GrasshopperCommand()
                 Case "commands", "help" : Return CommandsCommand()

@@ -321,7 +321,7 @@ Namespace RMA.OpenNURBS
     End Class
 
     Public Class OnLayer
-        Friend m_name As String = ""
+        Public m_name As String = ""
         Public m_color As New OnColor()
         Public m_layer_index As Integer = -1
 
