@@ -8,12 +8,14 @@ Namespace DevComponents.DotNetBar
         OrangeWithBackground
         Magenta
         VistaGlass
+        BlueWithBackground
     End Enum
 
     Public Enum eDotNetBarStyle
         Office2007
         StyleManagerControlled
         Windows7
+        Office2010
     End Enum
 
     Public Enum eColorSchemePart
@@ -21,6 +23,10 @@ Namespace DevComponents.DotNetBar
         PanelBackground2
         PanelBorder
         PanelText
+        ItemText
+        BarBackground
+        BarBackground2
+        BarDockedBorder
     End Enum
 
     Public Enum eCornerType
@@ -31,6 +37,7 @@ Namespace DevComponents.DotNetBar
     Public Enum eStyleBorderType
         None
         Solid
+        Etched
     End Enum
 
     Public Enum eStyleTextAlignment

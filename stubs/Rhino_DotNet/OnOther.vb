@@ -31,8 +31,8 @@ Namespace RMA.OpenNURBS
 
     Public Class OnTextDot
         Inherits OnGeometry
-        Private m_point As New On3dPoint()
-        Private m_text As String = ""
+        Public m_point As New On3dPoint()
+        Public m_text As String = ""
 
         Public Sub New()
         End Sub

@@ -444,7 +444,7 @@ Namespace RMA.Rhino
         End Function
 
         Public Function Point() As On3dPoint
-            Return m_point
+            Return Constrained(m_point)
         End Function
     End Class
 

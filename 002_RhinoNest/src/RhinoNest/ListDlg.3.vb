@@ -153,7 +153,7 @@ Partial Public Class ListDlg
 
     End Sub
 
-    Private Sub OnWizardFinish(ByVal sender As Object, ByVal e As EventArgs) Handles FinishButton.Click
+    Private Sub OnWizardFinish(ByVal sender As Object, ByVal e As EventArgs) Handles BrowseButton.Click
 
         ClassifyObjects()
         ComputeAreas()

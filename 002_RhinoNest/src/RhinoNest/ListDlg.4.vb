@@ -12,7 +12,7 @@ Partial Public Class ListDlg
     ''' <summary>
     ''' 刻字页转到完成页设置
     ''' </summary>
-    Private Sub OnWizardPageChanged(sender As Object, e As WizardPageChangeEventArgs) Handles MainWizard.WizardPageChanged
+    Private Sub OnWizardPageChanged(sender As Object, e As WizardPageChangeEventArgs) Handles WizardControl.WizardPageChanged
         If e.OldPage Is ListPage And e.NewPage Is ResultPage Then
             ResultPage.NextButtonEnabled = eWizardButtonState.True
             ClassifyObjects()
@@ -170,6 +170,8 @@ Partial Public Class ListDlg
                     curveAttributes.AddToGroup(grpIndex)
                     Dim bok03 = RhUtil.RhinoApp().ActiveDoc().ModifyObjectAttributes(objref, curveAttributes)
                 End If
+                ' A part's labels are added once, with its first object, not again for each member.
+                If j > 0 Then Continue For
                 Dim curveAttributes0 = New MRhinoObjectAttributes(objref.Object().Attributes())
 
                 '添加原始标记点
@@ -294,7 +296,7 @@ Partial Public Class ListDlg
     ''' <summary>
     ''' 选择第一个
     ''' </summary>
-    Private Sub GoToFirst(sender As Object, e As EventArgs) Handles FirstButton.Click
+    Private Sub GoToFirst(sender As Object, e As EventArgs) Handles DeleteButton.Click
         _currentIndex = 0
         ApplyAutoPreview()
         _conduit.SetIndex(_currentIndex)
@@ -306,7 +308,7 @@ Partial Public Class ListDlg
     ''' <summary>
     ''' 选择上一个
     ''' </summary>
-    Private Sub GoToPrevious(sender As Object, e As EventArgs) Handles PreviousButton.Click
+    Private Sub GoToPrevious(sender As Object, e As EventArgs) Handles EditButton.Click
         If _currentIndex > 0 Then
             _currentIndex -= 1
         End If
@@ -318,7 +320,7 @@ Partial Public Class ListDlg
     ''' <summary>
     ''' 选择下一个
     ''' </summary>
-    Private Sub GoToNext(sender As Object, e As EventArgs) Handles NextItemButton.Click
+    Private Sub GoToNext(sender As Object, e As EventArgs) Handles AddButton.Click
         If _currentIndex < _listObjects.Count - 1 Then
             _currentIndex += 1
         End If
@@ -330,7 +332,7 @@ Partial Public Class ListDlg
     ''' <summary>
     ''' 选择最后一个
     ''' </summary>
-    Private Sub GoToLast(sender As Object, e As EventArgs) Handles LastButton.Click
+    Private Sub GoToLast(sender As Object, e As EventArgs) Handles RemoveButton.Click
         _currentIndex = _listObjects.Count - 1
         ApplyAutoPreview()
         _conduit.SetIndex(_currentIndex)
@@ -401,7 +403,7 @@ Partial Public Class ListDlg
     ''' <summary>
     ''' 取消时关闭窗口
     ''' </summary>
-    Private Sub OnDialogClosing(sender As Object, e As CancelEventArgs) Handles MainWizard.CancelButtonClick
+    Private Sub OnDialogClosing(sender As Object, e As CancelEventArgs) Handles WizardControl.CancelButtonClick
         Close()
     End Sub
 
@@ -417,7 +419,7 @@ Partial Public Class ListDlg
     ''' <summary>
     ''' 第二步
     ''' </summary>
-    Private Sub OnRunPreviewClicked(sender As Object, e As EventArgs) Handles PreviewButton.Click
+    Private Sub OnRunPreviewClicked(sender As Object, e As EventArgs) Handles BackButton.Click
         Dim bbool As Boolean = ReleaseCapture()
         Me.Visible = False
         If PickPlaneOrigin(_currentIndex) Then
@@ -431,7 +433,7 @@ Partial Public Class ListDlg
     ''' <summary>
     ''' 第三步
     ''' </summary>
-    Private Sub OnSelectionPageShown(sender As Object, e As EventArgs) Handles SelectObjectsButton.Click
+    Private Sub OnSelectionPageShown(sender As Object, e As EventArgs) Handles SelectButton.Click
         ListPage.NextButtonEnabled = eWizardButtonState.True
         PickListObjects()
         Dim str As String = CurveGeometryHelpers.GetLocalizedString("1441") & "    " & _listObjects.Count.ToString
@@ -444,7 +446,7 @@ Partial Public Class ListDlg
     ''' <summary>
     ''' 旋转上下表面对换重新选择
     ''' </summary>
-    Private Sub FlipCurrentPlane(sender As Object, e As EventArgs) Handles FlipButton.Click
+    Private Sub FlipCurrentPlane(sender As Object, e As EventArgs) Handles MoveDownButton.Click
         Dim LayListItem As ListObject = _listObjects.Item(_currentIndex)
         Dim pla As OnPlane = LayListItem.pla
         If pla Is Nothing Then
@@ -466,7 +468,7 @@ Partial Public Class ListDlg
     ''' <summary>
     ''' 第四步 预加工
     ''' </summary>
-    Private Sub OnWizardFinishing(sender As Object, e As CancelEventArgs) Handles MainWizard.FinishButtonClick
+    Private Sub OnWizardFinishing(sender As Object, e As CancelEventArgs) Handles WizardControl.FinishButtonClick
         ShowAllObjects()
         If Not SingleRadio.Checked And Not _isRefreshing Then
             Dim bbool As Boolean = RebuildItems(False)

@@ -44,7 +44,7 @@ Partial Public Class ListDlg
         Public descriptionTag As String
     End Structure
 
-    Private Sub PickFaceButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PickFaceButton.Click
+    Private Sub PickFaceButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NextButton.Click
         Dim listObj As ListObject
         Dim brep As OnBrep
         Dim face As OnBrepFace
@@ -110,14 +110,14 @@ Partial Public Class ListDlg
         CustomAngleBox.Enabled = CustomAngleCheckBox.Checked
     End Sub
 
-    Private Sub UpdateNextButtonState(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
+    Private Sub UpdateNextButtonState(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveUpButton.Click
         Me.RebuildItems(False)
         If _listObjects.Count > 0 Then
             ResultPage.NextButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.Auto
         End If
     End Sub
 
-    Private Sub RotateTextPlus15(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotatePlusButton.Click
+    Private Sub RotateTextPlus15(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.Click
         Dim Index As Integer
 
 
@@ -142,7 +142,7 @@ Partial Public Class ListDlg
         RhUtil.RhinoApp.ActiveDoc.Redraw()
     End Sub
 
-    Private Sub RotateTextMinus15(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateMinusButton.Click
+    Private Sub RotateTextMinus15(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
         Dim Index As Integer
 
 
@@ -177,7 +177,7 @@ Partial Public Class ListDlg
         RhUtil.RhinoApp.ActiveDoc.Regen()
     End Sub
 
-    Private Sub DecreaseTextHeight(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DecreaseHeightButton.Click
+    Private Sub DecreaseTextHeight(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestButton.Click
         Dim Index As Integer
 
 
@@ -206,7 +206,7 @@ Partial Public Class ListDlg
         RhUtil.RhinoApp.ActiveDoc.Redraw()
     End Sub
 
-    Private Sub IncreaseTextHeight(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IncreaseHeightButton.Click
+    Private Sub IncreaseTextHeight(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
 
 
         Dim Index As Integer
@@ -234,31 +234,31 @@ Partial Public Class ListDlg
 
     End Sub
 
-    Private Sub HandlePreviewRequest(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewOption1.CheckedChanged
+    Private Sub HandlePreviewRequest(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportRadio.CheckedChanged
         Me.RebuildItems(True)
     End Sub
 
-    Private Sub HandleRefreshRequest(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewOption2.CheckedChanged
+    Private Sub HandleRefreshRequest(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SortRadio.CheckedChanged
         Me.RebuildItems(True)
     End Sub
 
-    Private Sub PreviewOnShown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewOption3.CheckedChanged
+    Private Sub PreviewOnShown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupRadio.CheckedChanged
         Me.RebuildItems(True)
     End Sub
 
-    Private Sub PreviewOnChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewOption4.CheckedChanged
+    Private Sub PreviewOnChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilterRadio.CheckedChanged
         Me.RebuildItems(True)
     End Sub
 
-    Private Sub PreviewOnLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewOption5.CheckedChanged
+    Private Sub PreviewOnLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CustomRadio.CheckedChanged
         Me.RebuildItems(True)
     End Sub
 
-    Private Sub ClearPreview(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextModeCheckBox.CheckedChanged
+    Private Sub ClearPreview(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectedRadio.CheckedChanged
         Me.RebuildItems(False)
     End Sub
 
-    Private Sub ClearPreviewOnLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NormalModeCheckBox.CheckedChanged
+    Private Sub ClearPreviewOnLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllRadio.CheckedChanged
         Me.RebuildItems(False)
     End Sub
 
@@ -304,18 +304,18 @@ Partial Public Class ListDlg
     Private Sub HandleUnusedEventThree(ByVal sender As Object, ByVal e As System.EventArgs) Handles CustomAngleBox.MouseLeave
     End Sub
 
-    Private Sub SaveDescription(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveDescriptionButton.Click
+    Private Sub SaveDescription(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondaryButton.Click
         Dim listObj = _listObjects.Item(_currentIndex)
         listObj.descriptionTag = DescriptionBox.Text
         _listObjects.Item(_currentIndex) = listObj
         Me.RebuildItems(False)
     End Sub
 
-    Private Sub PreviewOnValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ObjectNameCheckBox.Click
+    Private Sub PreviewOnValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrimaryButton.Click
         Me.RebuildItems(True)
     End Sub
 
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ListWizard.HelpButtonClick
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles WizardControl.HelpButtonClick
         CurveGeometryHelpers.RunCommand("Listping")
     End Sub
 End Class

@@ -300,7 +300,7 @@ Partial Class SliceDlg
         Return RhUtil.RhinoPlanarClosedCurveContainmentTest(outerCurve, innerCurve) = 3
     End Function
 
-    Private Sub OnOkClick(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SliceWizard.FinishButtonClick
+    Private Sub OnOkClick(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MainWizard.FinishButtonClick
         ' Everything SliceObjects adds falls inside this one undo record, so a single undo removes
         ' the whole layout.
         RhUtil.RhinoApp().ActiveDoc().BeginUndoRecord(CurveTools.StringResources2.GetString(38484))
@@ -318,11 +318,11 @@ Partial Class SliceDlg
         End If
     End Sub
 
-    Private Sub OnDialogClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SliceWizard.CancelButtonClick
+    Private Sub OnDialogClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MainWizard.CancelButtonClick
         Close()
     End Sub
 
-    Private Sub OnPageValidating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SliceWizard.BackButtonClick
+    Private Sub OnPageValidating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MainWizard.BackButtonClick
     End Sub
 
     Private Sub ToggleSlicing(ByVal sender As Object, ByVal e As EventArgs) Handles ActionButton.Click

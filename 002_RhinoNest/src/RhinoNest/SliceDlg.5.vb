@@ -28,11 +28,9 @@ Partial Public Class SliceDlg
     ''' Handles the help button, not form closing, and runs a Rhino command whose text comes from
     ''' the string resources.
     ''' </summary>
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles HelpHost.HelpButtonClick
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MainWizard.HelpButtonClick
         CurveGeometryHelpers.RunCommand(StringResources2.GetString(38495))
     End Sub
-
-    Private Declare Function ReleaseCapture Lib "user32" () As Boolean
 
 #End Region
 
@@ -137,7 +135,7 @@ Partial Public Class SliceDlg
 
 
     End Sub
-    Private Sub HideSpacing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NoTagOption.CheckedChanged
+    Private Sub HideSpacing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeRadioFour.CheckedChanged
         SetSpacingVisible(False)
     End Sub
     Private Sub SetSpacingVisible(ByVal show As Boolean)
@@ -148,15 +146,15 @@ Partial Public Class SliceDlg
 
 
     End Sub
-    Private Sub ShowSpacing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DotTagOption.CheckedChanged
+    Private Sub ShowSpacing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeRadioThree.CheckedChanged
         SetSpacingVisible(True)
     End Sub
 
-    Private Sub ShowSpacingForTags(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextTagOption.CheckedChanged
+    Private Sub ShowSpacingForTags(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeRadioTwo.CheckedChanged
         SetSpacingVisible(True)
     End Sub
 
-    Private Sub ShowSpacingForCurves(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CurveTagOption.CheckedChanged
+    Private Sub ShowSpacingForCurves(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeRadioOne.CheckedChanged
         SetSpacingVisible(True)
     End Sub
 
