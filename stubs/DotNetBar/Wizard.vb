@@ -207,12 +207,12 @@ Namespace DevComponents.DotNetBar
             _footer.Controls.AddRange(New Control() {_backButton, _nextButton, _finishButton, _cancelButton, _helpButton})
             Controls.Add(_footer)
             LayoutFooter()
-            AddHandler _footer.Resize, Sub() LayoutFooter()
-            AddHandler _backButton.Click, Sub() OnButton(BackButtonClickEvent, eWizardPageChangeSource.BackButton)
-            AddHandler _nextButton.Click, Sub() OnButton(NextButtonClickEvent, eWizardPageChangeSource.NextButton)
-            AddHandler _finishButton.Click, Sub() OnButton(FinishButtonClickEvent, eWizardPageChangeSource.Code)
-            AddHandler _cancelButton.Click, Sub() OnButton(CancelButtonClickEvent, eWizardPageChangeSource.Code)
-            AddHandler _helpButton.Click, Sub() OnButton(HelpButtonClickEvent, eWizardPageChangeSource.Code)
+            AddHandler _footer.Layout, Sub() LayoutFooter()
+            AddHandler _backButton.Click, Sub() If Clicked(BackButtonClickEvent) Then NavigateBack()
+            AddHandler _nextButton.Click, Sub() If Clicked(NextButtonClickEvent) Then NavigateNext()
+            AddHandler _finishButton.Click, Sub() Clicked(FinishButtonClickEvent)
+            AddHandler _cancelButton.Click, Sub() Clicked(CancelButtonClickEvent)
+            AddHandler _helpButton.Click, Sub() Clicked(HelpButtonClickEvent)
         End Sub
 
         Public Property BackButtonText As String
@@ -314,13 +314,12 @@ Namespace DevComponents.DotNetBar
             Return WizardPages(index)
         End Function
 
-        Private Sub OnButton(handler As CancelEventHandler, source As eWizardPageChangeSource)
+        ''' <summary>Raises a button's event; False when a handler cancelled it.</summary>
+        Private Function Clicked(handler As CancelEventHandler) As Boolean
             Dim e As New CancelEventArgs()
             If handler IsNot Nothing Then handler(Me, e)
-            If e.Cancel Then Return
-            If source = eWizardPageChangeSource.NextButton Then NavigateNext()
-            If source = eWizardPageChangeSource.BackButton Then NavigateBack()
-        End Sub
+            Return Not e.Cancel
+        End Function
 
         ''' <summary>Raises WizardPageChanging, shows the page it settles on, raises WizardPageChanged.</summary>
         Private Function ChangePage(target As WizardPage, source As eWizardPageChangeSource) As Boolean

@@ -135,8 +135,9 @@ Namespace RMA.Rhino
         End Function
 
         ''' <summary>
-        ''' The union of closed planar curves where no two cross: the curves that lie inside no other.
-        ''' Crossing curves, open ones or none at all answer Nothing, as a failed union does.
+        ''' The union of closed planar curves where no two cross: the curves that lie inside no other
+        ''' (of curves lying on each other, the first). Crossing curves, open ones or none at all answer
+        ''' Nothing, as a failed union does.
         ''' </summary>
         Public Shared Function RhinoCurveBooleanUnion(curves() As IOnCurve, Optional tolerance As Double = 0.001) As OnCurve()
             If curves Is Nothing OrElse curves.Length = 0 Then Return Nothing
@@ -146,6 +147,11 @@ Namespace RMA.Rhino
                 Dim inside As Boolean = False
                 For j As Integer = 0 To curves.Length - 1
                     If i = j Then Continue For
+                    ' A curve lying on another one is that one: the first of them stands for both.
+                    If OnEachOther(curves(i), curves(j), tolerance) Then
+                        If j < i Then inside = True
+                        Continue For
+                    End If
                     Select Case RhinoPlanarClosedCurveContainmentTest(curves(j), curves(i), Nothing, tolerance)
                         Case 1, -1 : Return Nothing
                         Case 3 : inside = True
@@ -154,6 +160,11 @@ Namespace RMA.Rhino
                 If Not inside Then outer.Add(curves(i).DuplicateCurve())
             Next
             Return outer.ToArray()
+        End Function
+
+        Private Shared Function OnEachOther(a As IOnCurve, b As IOnCurve, tolerance As Double) As Boolean
+            Return a.TessellationPoints().All(Function(p) RhinoPointInPlanarClosedCurve(p, b, Nothing, tolerance) = 2) AndAlso
+                   b.TessellationPoints().All(Function(p) RhinoPointInPlanarClosedCurve(p, a, Nothing, tolerance) = 2)
         End Function
 
         ''' <summary>A closed polyline swept along the direction by the distance; Nothing for any other curve.</summary>
