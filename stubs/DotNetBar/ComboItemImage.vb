@@ -1,5 +1,5 @@
 ' Stand-in for the DevComponents DotNetBar controls, which can't be had here: the combo item's
-' picture and the check box's checked value, kept as plain values.
+' picture and the style's second colour, kept as plain values.
 Namespace DevComponents.Editors
 
     Partial Public Class ComboItem
@@ -8,9 +8,9 @@ Namespace DevComponents.Editors
     End Class
 End Namespace
 
-Namespace DevComponents.DotNetBar.Controls
+Namespace DevComponents.DotNetBar
 
-    Partial Public Class CheckBoxX
-        Public Property CheckValue As Object
+    Partial Public Class ElementStyle
+        Public Property BackColor2 As Color
     End Class
 End Namespace
