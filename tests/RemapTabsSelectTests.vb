@@ -40,7 +40,7 @@ Public Class RemapTabsSelectTests
 
     <Fact>
     Public Sub CommandsShowTheActivationDialogAndFail()
-        For Each name As String In {"RhinoNestTabsByCurves", "RhinoNestSelectbySheet"}
+        For Each name As String In {"RhinoNestRemapObj", "RhinoNestTabsByCurves", "RhinoNestSelectbySheet"}
             Dim shown As Integer = 0
             WhenShown(Of LicenseSetupDlg)(Sub(d)
                                               shown += 1
@@ -49,8 +49,71 @@ Public Class RemapTabsSelectTests
             Assert.False(Host.RunCommand(name), name)
             Assert.Equal(1, shown)
         Next
+        Assert.Empty(Application.OpenForms.OfType(Of RemapDlg)())
         Assert.Empty(Application.OpenForms.OfType(Of RhinoNestTabsByCurvesDlg)())
         Assert.Empty(Application.OpenForms.OfType(Of SelectBySheetDlg)())
+        ' The dialog-less remap prints the word and the licence's key instead.
+        Dim output As String = Run("RhinoNestRemapObjNoDlg")
+        Assert.Contains("Activation" & GlobalFunction.license.ProductKey, output)
+        Assert.Contains("RhinoNestRemapObjNoDlg ended: failure", output)
+    End Sub
+
+    Private Shared Function Wizard(dlg As RemapDlg, button As String) As Button
+        Return Member(Of Button)(dlg.RemapWizard, button)
+    End Function
+
+    <Fact>
+    Public Sub RemapLaysCopiesOfThePartsFlatInARowEachInANewGroupWithNumberDots()
+        Dim doc As MRhinoDoc = OpenDrawing("polyline 0,0,0 10,0,0 10,0,5 0,0,5 0,0,0 name=wall",
+                                           "box 20,0,0 30,8,3 name=block",
+                                           "polyline 40,0,10 60,0,10 60,10,10 40,10,10 40,0,10 name=outer group=G",
+                                           "polyline 45,3,10 50,3,10 50,6,10 45,6,10 45,3,10 name=hole group=G")
+        Using dlg As RemapDlg = Shown(New RemapDlg())
+            Click(dlg, "BrowseButton", "wall block outer")
+            Assert.Equal("Number of parts= 3", dlg.InfoLabel.Text)
+            Wizard(dlg, "_nextButton").PerformClick()
+            dlg.DotRadio.Checked = True
+            dlg.GroupCheckBox.Checked = True
+            Wizard(dlg, "_finishButton").PerformClick()
+            Assert.True(dlg.IsDisposed)
+        End Using
+        ' The originals stay; each copy lies on z = 0 from x = 0 on, the group's two curves together.
+        Dim copies As MRhinoObject() = doc.Objects().Skip(4).Where(Function(o) o.Attributes().m_name <> "").ToArray()
+        Assert.Equal({"0,0-10,5", "10,0-20,8", "20,0-40,10", "25,3-30,6"}, Boxes(copies))
+        Dim groupOf As Func(Of String, Integer) = Function(name) copies.Single(Function(o) o.Attributes().m_name = name).Attributes().TopGroup()
+        Assert.Equal(groupOf("outer"), groupOf("hole"))
+        Assert.Equal(4, {groupOf("wall"), groupOf("block"), groupOf("outer"), doc.Objects()(2).Attributes().TopGroup()}.Distinct().Count())
+        ' One dot a part at the original and one at the copy, in the copy's group.
+        Dim dots As MRhinoObject() = doc.Objects().Where(Function(o) TypeOf o.Geometry() Is OnTextDot).ToArray()
+        Assert.Equal({"1", "1", "2", "2", "3", "3"}, dots.Select(Function(d) CType(d.Geometry(), OnTextDot).TextString()).OrderBy(Function(t) t))
+        Assert.Contains(dots, Function(d) CType(d.Geometry(), OnTextDot).TextString() = "3" AndAlso d.Attributes().TopGroup() = groupOf("outer"))
+    End Sub
+
+    <Fact>
+    Public Sub RemapStepsThroughThePartsAndTurnsTheChosenOne()
+        Dim doc As MRhinoDoc = OpenDrawing("polyline 0,0,0 10,0,0 10,0,5 0,0,5 0,0,0 name=wall", "box 20,0,0 30,8,3 name=block")
+        Using dlg As RemapDlg = Shown(New RemapDlg())
+            Click(dlg, "BrowseButton", "wall block")
+            Wizard(dlg, "_nextButton").PerformClick()
+            dlg.EnableRemapCheckBox.Checked = True
+            Assert.True(dlg.OptionsPanel.Visible)
+            Dim index As Func(Of Integer) = Function() Member(Of Integer)(dlg, "_currentIndex")
+            ' First, Previous, Next and Last keep to the parts; the face button shows for a brep only.
+            Assert.False(dlg.FacesButton.Visible)
+            For Each move As Tuple(Of String, Integer) In {Tuple.Create("PreviewButton", 0), Tuple.Create("SkipButton", 1), Tuple.Create("SkipButton", 1),
+                                                         Tuple.Create("ResetButton", 0), Tuple.Create("ApplyButton", 1)}
+                Member(Of Button)(dlg, move.Item1).PerformClick()
+                Assert.Equal(move.Item2, index())
+            Next
+            Assert.True(dlg.FacesButton.Visible)
+            dlg.CloseButton.PerformClick()
+            ' Done lays the parts out in the preview only.
+            dlg.ApplyButton2.PerformClick()
+            Assert.Equal(2, doc.Objects().Length)
+            Wizard(dlg, "_finishButton").PerformClick()
+        End Using
+        ' The block is turned a quarter: 8 along x, 10 along y; no labels.
+        Assert.Equal({"0,0-10,5", "10,0-18,10"}, Boxes(doc.Objects().Skip(2)))
     End Sub
 
     <Fact>

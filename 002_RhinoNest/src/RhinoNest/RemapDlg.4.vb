@@ -6,8 +6,6 @@ Namespace RhinoNest
 Partial Public Class RemapDlg
     Inherits System.Windows.Forms.Form
 
-    Private Declare Function ReleaseCapture Lib "user32" () As Boolean
-
     ''' <summary>
     ''' Returns False for a null brep, no faces, no usable face or zero largest area. index,
     ''' outPlane and mesh are only meaningful when it returns True.
@@ -84,7 +82,7 @@ Partial Public Class RemapDlg
 
         'new construct mesh
         mesh = New OnMesh
-        Dim bMesher As Boolean = bestFace.CreateMesh(GetMeshParameters(), mesh)
+        Dim bMesher As Boolean = bestFace.CreateMesh(GetMeshParameters(), mesh) IsNot Nothing
         Return True
     End Function
 

@@ -167,6 +167,9 @@ Partial Public Class RemapDlg
 
                 RMA.Rhino.RhUtil.RhinoApp().ActiveDoc().ModifyObjectAttributes(newobjectRef, atts)
 
+                ' A part's labels are made once, with its first object.
+                If j > 0 Then Continue For
+
                 ' These are the original's attributes, read before any label is grouped with it;
                 ' its top group decides whether the original-position labels join that group or a
                 ' new group shared with the original.
@@ -332,7 +335,7 @@ Partial Public Class RemapDlg
 
     End Sub
 
-    Private Sub OnFirstClicked(sender As Object, e As EventArgs) Handles FirstButton.Click
+    Private Sub OnFirstClicked(sender As Object, e As EventArgs) Handles ResetButton.Click
         _currentIndex = 0
 
         ApplyCurrent()
@@ -345,7 +348,7 @@ Partial Public Class RemapDlg
 
     End Sub
 
-    Private Sub OnPreviousClicked(sender As Object, e As EventArgs) Handles PreviousButton.Click
+    Private Sub OnPreviousClicked(sender As Object, e As EventArgs) Handles PreviewButton.Click
 
         If _currentIndex > 0 Then
             _currentIndex -= 1
@@ -361,7 +364,7 @@ Partial Public Class RemapDlg
 
     End Sub
 
-    Private Sub OnNextClicked(sender As Object, e As EventArgs) Handles NextButton.Click
+    Private Sub OnNextClicked(sender As Object, e As EventArgs) Handles SkipButton.Click
 
         ' The index never goes past the last part; the Previous handler likewise never lets it go
         ' below zero.
@@ -380,7 +383,7 @@ Partial Public Class RemapDlg
         RMA.Rhino.RhUtil.RhinoApp().ActiveView().Redraw()
     End Sub
 
-    Private Sub OnLastClicked(sender As Object, e As EventArgs) Handles LastButton.Click
+    Private Sub OnLastClicked(sender As Object, e As EventArgs) Handles ApplyButton.Click
 
         ' With an empty list this sets the index to -1.
         _currentIndex = _remapObjects.Count - 1
@@ -411,7 +414,7 @@ Partial Public Class RemapDlg
 
     End Sub
 
-    Private Sub OnApplyClicked(sender As Object, e As EventArgs) Handles ApplyButton.Click
+    Private Sub OnApplyClicked(sender As Object, e As EventArgs) Handles AddButton.Click
 
         Dim locked As Boolean = ReleaseCapture()
 
@@ -437,7 +440,7 @@ Partial Public Class RemapDlg
 
     End Sub
 
-    Private Sub OnPageShown(sender As Object, e As EventArgs) Handles SelectButton.Click
+    Private Sub OnPageShown(sender As Object, e As EventArgs) Handles BrowseButton.Click
 
 
         FirstPage.NextButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.True
@@ -455,7 +458,7 @@ Partial Public Class RemapDlg
         End If
     End Sub
 
-    Private Sub OnRotateClicked(sender As Object, e As EventArgs) Handles RotateButton.Click
+    Private Sub OnRotateClicked(sender As Object, e As EventArgs) Handles NextButton.Click
 
         Dim remap As remapObject = _remapObjects(_currentIndex)
         Dim opla As RMA.OpenNURBS.OnPlane = remap.Plane

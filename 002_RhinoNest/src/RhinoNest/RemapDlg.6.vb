@@ -56,7 +56,7 @@ Partial Public Class RemapDlg
 #End Region
 
 #Region "RepickFace"
-    Private Sub PickFaceClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PickFaceButton.Click
+    Private Sub PickFaceClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FacesButton.Click
         'select a brep object
         Dim remapObject As remapObject = _remapObjects(_currentIndex)
         Dim brep As OnBrep = remapObject.brep
@@ -133,7 +133,7 @@ Partial Public Class RemapDlg
 
     End Sub
 
-    Private Sub OnWizardPageShow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemapButton.Click
+    Private Sub OnWizardPageShow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton2.Click
         ' The flag is set before RemapAllObjects runs. The Next button is released only when at
         ' least one object was collected.
         IsInitialized = True
@@ -145,7 +145,7 @@ Partial Public Class RemapDlg
 
     End Sub
 
-    Private Sub RotateClockwiseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateClockwiseButton.Click
+    Private Sub RotateClockwiseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         Dim remapObject As remapObject = _remapObjects(_currentIndex)
         Dim pla As OnPlane = remapObject.Plane
 
@@ -162,7 +162,7 @@ Partial Public Class RemapDlg
 
     End Sub
 
-    Private Sub RotateCounterClockwiseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateCounterClockwiseButton.Click
+    Private Sub RotateCounterClockwiseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChooseButton.Click
         Dim remapObject As remapObject = _remapObjects(_currentIndex)
         Dim pla As OnPlane = remapObject.Plane
         If IsNothing(pla) Then Exit Sub
