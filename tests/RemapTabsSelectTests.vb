@@ -157,8 +157,8 @@ Public Class RemapTabsSelectTests
 
     Private Shared ReadOnly Sheets() As String = {
         "polyline 0,0,0 100,0,0 100,50,0 0,50,0 0,0,0 name=sheet1 21496=1",
-        "polyline 5,5,0 25,5,0 25,15,0 5,15,0 5,5,0 name=partA 877=1",
-        "polyline 30,5,0 50,5,0 50,25,0 30,25,0 30,5,0 name=partB 877=1",
+        "polyline 5.5,5,0 25,5,0 25,15,0 5.5,15,0 5.5,5,0 name=partA 877=1",
+        "polyline 30.5,5,0 50,5,0 50,25,0 30.5,25,0 30.5,5,0 name=partB 877=1",
         "polyline 120,0,0 220,0,0 220,50,0 120,50,0 120,0,0 name=sheet2 21496=2",
         "polyline 125,5,0 145,5,0 145,15,0 125,15,0 125,5,0 name=partC 877=2",
         "polyline 300,0,0 310,0,0 310,10,0 300,10,0 300,0,0 name=loose"}
@@ -182,10 +182,10 @@ Public Class RemapTabsSelectTests
     End Sub
 
     <Fact>
-    Public Sub SelectBySheetPrintsAWindowAroundTheSheetsPartThroughTheHostsPrintCommand()
+    Public Sub SelectBySheetPrintsAWindowAroundTheSheetsPartsThroughTheHostsPrintCommand()
         OpenDrawing(Sheets)
         Using dlg As SelectBySheetDlg = Shown(New SelectBySheetDlg())
-            Member(Of CheckedListBox)(dlg, "CheckedListBox1").SetItemChecked(1, True)
+            Member(Of CheckedListBox)(dlg, "CheckedListBox1").SetItemChecked(0, True)
             Dim printDialog As String = Nothing
             Dim timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
@@ -201,8 +201,9 @@ Public Class RemapTabsSelectTests
             TakeOutput()
             Member(Of Button)(dlg, "ButtonPrint").PerformClick()
             Assert.Equal("Print", printDialog)
-            Assert.Contains("Print area 124,4,0 .. 146,16,0", TakeOutput())
-            Assert.Equal({"partC"}, SelectedNames())
+            ' One unit around both parts of sheet 1.
+            Assert.Contains("Print area 4.5,4,0 .. 51,26,0", TakeOutput())
+            Assert.Equal({"partA", "partB"}, SelectedNames())
         End Using
     End Sub
 End Class

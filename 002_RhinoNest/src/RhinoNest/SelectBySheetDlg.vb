@@ -268,7 +268,7 @@ Public Class SelectBySheetDlg
                     If pNestNumbers.Contains(nestNumber) Then
                         Dim objRef As New MRhinoObjRef(obj)
                         obj.Select(True)
-                        bBox = objRef.Object().BoundingBox()
+                        bBox.Union(objRef.Object().BoundingBox())
                     End If
                 End If
             End If
@@ -279,10 +279,10 @@ Public Class SelectBySheetDlg
         ' box from (10.5, 4) to (20, 8) gives a window from (9.5, 3) to (21, 9).
         Dim pntMin As New On3dPoint(bBox.m_min.x - 1.0, bBox.m_min.y - 1.0, 0.0)
         Dim pntMax As New On3dPoint(bBox.m_max.x + 1.0, bBox.m_max.y + 1.0, 0.0)
-        Dim strMinX As String = pntMin.x.ToString(vbNullString).Replace(".", "")
-        Dim strMinY As String = pntMin.y.ToString(vbNullString).Replace(".", "")
-        Dim strMaxX As String = pntMax.x.ToString(vbNullString).Replace(".", "")
-        Dim strMaxY As String = pntMax.y.ToString(vbNullString).Replace(".", "")
+        Dim strMinX As String = pntMin.x.ToString(vbNullString)
+        Dim strMinY As String = pntMin.y.ToString(vbNullString)
+        Dim strMaxX As String = pntMax.x.ToString(vbNullString)
+        Dim strMaxY As String = pntMax.y.ToString(vbNullString)
 
         Dim strCommand As String = _
             String.Format("-Print Window {0},{1} {2},{3}", strMinX, strMinY, strMaxX, strMaxY)
