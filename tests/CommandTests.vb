@@ -61,7 +61,7 @@ Public Class CommandTests
         Assert.Equal(before, Host.ListText())
     End Sub
 
-    <Fact(Skip:="ListCommand.vb (RhinoNestLicense) is left out of the build until ListDlg of issue 6 compiles")>
+    <Fact>
     Public Sub LicenseCommandShowsTheActivationDialogAndSucceeds()
         Dim shown As Integer = 0
         WhenShown(Of LicenseSetupDlg)(Sub(dlg)
