@@ -627,7 +627,7 @@ Namespace RMA.OpenNURBS
     End Class
 
     Public Class On3dPointArray
-        Inherits OnArray(Of On3dPoint)
+        Inherits IOn3dPointArray
 
         Public Sub New()
         End Sub

@@ -130,6 +130,7 @@ Namespace RMA.Rhino
             Public Values As String()
             Public Current As Integer
             Public Number As DoubleOption
+            Public IntegerValue As IntegerOption
             Public Minimum As Double = Double.MinValue
             Public Maximum As Double = Double.MaxValue
             Public IsInteger As Boolean
@@ -313,6 +314,7 @@ Namespace RMA.Rhino
                     Loop
                     If o.IsInteger Then d = Math.Round(d)
                     o.Number.Value = d
+                    If o.IntegerValue IsNot Nothing Then o.IntegerValue.Value = CInt(d)
                     picked.m_number_option_value = d
                 Case OptionKind.List
                     Do

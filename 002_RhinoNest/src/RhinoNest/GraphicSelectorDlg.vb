@@ -34,8 +34,8 @@ Public Class GraphicSelectorDlg
             CurveGeometryHelpers.Conduit.Enable()
         End If
         ' The order of these nine items must match both Select Case blocks that map
-        ' OrientationCombo.SelectedIndex to and from ObjectOrientation: index 0 is None, 7 is
-        ' ORIENTATION and 8 is the Case Else slot.
+        ' OrientationCombo.SelectedIndex to and from ObjectOrientation: index 0 is Fixed, 7 is
+        ' Angle15 and 8 is the Case Else slot (Free).
         OrientationCombo.Items.Add(CurveGeometryHelpers.GetLocalizedString("Graphic Number"))
         OrientationCombo.Items.Add("Label Start At: {0}")
         OrientationCombo.Items.Add(CurveGeometryHelpers.GetLocalizedString("Graphic Area"))
@@ -47,9 +47,9 @@ Public Class GraphicSelectorDlg
         OrientationCombo.Items.Add(CurveGeometryHelpers.GetLocalizedString("Graphic Orientation"))
         OrientationCombo.SelectedIndex = 0
 
-        ' These fifteen items map by position to ObjectCriterion, None at 0 through NotEmpty at
-        ' 14, in ConfirmButton_Click and UpdateInputControlsDialog; reordering them changes which
-        ' criterion gets saved.
+        ' These fifteen items map by position to ObjectCriterion, None at 0 through
+        ' PerimeterPairWithMinimalAreaOfRectangularHull_ConstructPair at 14, in ConfirmButton_Click and
+        ' UpdateInputControlsDialog; reordering them changes which criterion gets saved.
         CriterionCombo.Items.Add("All Criterions")
         CriterionCombo.Items.Add("Starts With")
         CriterionCombo.Items.Add("Ends With")
@@ -90,13 +90,13 @@ Public Class GraphicSelectorDlg
         ' LayerCombo_SelectedIndexChanged relies on this when it compares against m_layer_index.
         For i As Integer = 0 To lcRhObjLayerNames.Count - 1
             layerColor = New OnColor
-            layerColor = CType(lcRhObjLayerNames(i), IOnLayer).Color()
+            layerColor = CType(lcRhObjLayerNames(i), OnLayer).Color()
             lcColor = Color.FromArgb(255, layerColor.Red, layerColor.Green, layerColor.Blue)
             lcImage = Nothing
             Dim lcImageOk As Boolean = getRectangleImage(lcColor, lcImage)
             tempCitem = New DevComponents.Editors.ComboItem
             tempCitem.Image = lcImage
-            tempCitem.Text = CType(lcRhObjLayerNames(i), IOnLayer).m_name
+            tempCitem.Text = CType(lcRhObjLayerNames(i), OnLayer).m_name
             LayerCombo.Items.Add(tempCitem)
         Next
         ' Selects the current layer. fDataIsReady is still False here, so this does not change the
@@ -111,7 +111,7 @@ Public Class GraphicSelectorDlg
     ''' </summary>
     Private Function GetLayers(ByRef lclistOfRhObjLayers As List(Of IRhinoLayer), ByRef rhCurrentLayerIndex As Integer) As Boolean
         Dim lcLayerTable As MRhinoLayerTable = RhinoApp.ActiveDoc.m_layer_table
-        rhCurrentLayerIndex = CType(lcLayerTable.CurrentLayer, IOnLayer).m_layer_index
+        rhCurrentLayerIndex = CType(lcLayerTable.CurrentLayer, OnLayer).m_layer_index
         For i As Integer = 0 To lcLayerTable.LayerCount - 1
             Dim lcLayer As IRhinoLayer = lcLayerTable(i)
             If lcLayer Is Nothing Then
@@ -383,23 +383,23 @@ Public Class GraphicSelectorDlg
         ' Each case number is a position in OrientationCombo as filled in the Load handler.
         Select Case OrientationCombo.SelectedIndex
             Case 0
-                uorientation = RhinoNestObject.ObjectOrientation.[None]
+                uorientation = RhinoNestObject.ObjectOrientation.Fixed
             Case 1
-                uorientation = RhinoNestObject.ObjectOrientation.Area
+                uorientation = RhinoNestObject.ObjectOrientation.Mirror
             Case 2
-                uorientation = RhinoNestObject.ObjectOrientation.ANZAHL
+                uorientation = RhinoNestObject.ObjectOrientation.Positive90Negative90
             Case 3
-                uorientation = RhinoNestObject.ObjectOrientation.U
+                uorientation = RhinoNestObject.ObjectOrientation.Angle90
             Case 4
-                uorientation = RhinoNestObject.ObjectOrientation.NAME
+                uorientation = RhinoNestObject.ObjectOrientation.Angle60
             Case 5
-                uorientation = RhinoNestObject.ObjectOrientation.REMARK
+                uorientation = RhinoNestObject.ObjectOrientation.Angle45
             Case 6
-                uorientation = RhinoNestObject.ObjectOrientation.TEXTN
+                uorientation = RhinoNestObject.ObjectOrientation.Angle30
             Case 7
-                uorientation = RhinoNestObject.ObjectOrientation.ORIENTATION
+                uorientation = RhinoNestObject.ObjectOrientation.Angle15
             Case Else
-                uorientation = RhinoNestObject.ObjectOrientation.[DEFAULT]
+                uorientation = RhinoNestObject.ObjectOrientation.Free
         End Select
 
         Dim ucriterion As RhinoNestObject.ObjectCriterion
@@ -407,33 +407,33 @@ Public Class GraphicSelectorDlg
             Case 0
                 ucriterion = RhinoNestObject.ObjectCriterion.[None]
             Case 1
-                ucriterion = RhinoNestObject.ObjectCriterion.StartWith
+                ucriterion = RhinoNestObject.ObjectCriterion.MinimizeSizeByX
             Case 2
-                ucriterion = RhinoNestObject.ObjectCriterion.EndWith
+                ucriterion = RhinoNestObject.ObjectCriterion.MinimizeSizeByY
             Case 3
-                ucriterion = RhinoNestObject.ObjectCriterion.Equal
+                ucriterion = RhinoNestObject.ObjectCriterion.MinimizePerimeter
             Case 4
-                ucriterion = RhinoNestObject.ObjectCriterion.Contains
+                ucriterion = RhinoNestObject.ObjectCriterion.MinimizeArea
             Case 5
-                ucriterion = RhinoNestObject.ObjectCriterion.NotEqual
+                ucriterion = RhinoNestObject.ObjectCriterion.PerimeterForPairIdenticalOfRectangularHull_SearchForPair
             Case 6
-                ucriterion = RhinoNestObject.ObjectCriterion.NotStartWith
+                ucriterion = RhinoNestObject.ObjectCriterion.PerimeterWithMinimalAreaOfRectangularHull_SearchForPair
             Case 7
-                ucriterion = RhinoNestObject.ObjectCriterion.NotContains
+                ucriterion = RhinoNestObject.ObjectCriterion.PerimeterPairWithMinimalPerimeterOfRectangularHull_SearchForAngle
             Case 8
-                ucriterion = RhinoNestObject.ObjectCriterion.NotEndWith
+                ucriterion = RhinoNestObject.ObjectCriterion.PerimeterPairWithMinimalAreaOfRectangularHull_SearchForAngle
             Case 9
-                ucriterion = RhinoNestObject.ObjectCriterion.EqualString
+                ucriterion = RhinoNestObject.ObjectCriterion.OnlySearchForAngleForLattice
             Case 10
-                ucriterion = RhinoNestObject.ObjectCriterion.Include
+                ucriterion = RhinoNestObject.ObjectCriterion.ConstructLatticePlacement
             Case 11
-                ucriterion = RhinoNestObject.ObjectCriterion.NotEqualString
+                ucriterion = RhinoNestObject.ObjectCriterion.PerimeterForPairIdenticalOfRectangularHull_ConstructPair
             Case 12
-                ucriterion = RhinoNestObject.ObjectCriterion.NotInclude
+                ucriterion = RhinoNestObject.ObjectCriterion.PerimeterWithMinimalAreaOfRectangularHull_ConstructPair
             Case 13
-                ucriterion = RhinoNestObject.ObjectCriterion.Empty
+                ucriterion = RhinoNestObject.ObjectCriterion.PerimeterPairWithMinimalPerimeterOfRectangularHull_ConstructPair
             Case 14
-                ucriterion = RhinoNestObject.ObjectCriterion.NotEmpty
+                ucriterion = RhinoNestObject.ObjectCriterion.PerimeterPairWithMinimalAreaOfRectangularHull_ConstructPair
             Case Else
                 ucriterion = RhinoNestObject.ObjectCriterion.[None]
         End Select
@@ -522,21 +522,21 @@ Public Class GraphicSelectorDlg
             OrientationCombo.SelectedIndex = -1
         Else
             Select Case anObject.Orientation
-                Case RhinoNestObject.ObjectOrientation.[None]
+                Case RhinoNestObject.ObjectOrientation.Fixed
                     OrientationCombo.SelectedIndex = 0
-                Case RhinoNestObject.ObjectOrientation.Area
+                Case RhinoNestObject.ObjectOrientation.Mirror
                     OrientationCombo.SelectedIndex = 1
-                Case RhinoNestObject.ObjectOrientation.ANZAHL
+                Case RhinoNestObject.ObjectOrientation.Positive90Negative90
                     OrientationCombo.SelectedIndex = 2
-                Case RhinoNestObject.ObjectOrientation.U
+                Case RhinoNestObject.ObjectOrientation.Angle90
                     OrientationCombo.SelectedIndex = 3
-                Case RhinoNestObject.ObjectOrientation.NAME
+                Case RhinoNestObject.ObjectOrientation.Angle60
                     OrientationCombo.SelectedIndex = 4
-                Case RhinoNestObject.ObjectOrientation.REMARK
+                Case RhinoNestObject.ObjectOrientation.Angle45
                     OrientationCombo.SelectedIndex = 5
-                Case RhinoNestObject.ObjectOrientation.TEXTN
+                Case RhinoNestObject.ObjectOrientation.Angle30
                     OrientationCombo.SelectedIndex = 6
-                Case RhinoNestObject.ObjectOrientation.ORIENTATION
+                Case RhinoNestObject.ObjectOrientation.Angle15
                     OrientationCombo.SelectedIndex = 7
                 Case Else
                     OrientationCombo.SelectedIndex = 8
@@ -553,33 +553,33 @@ Public Class GraphicSelectorDlg
             Select Case anObject.Criterion
                 Case RhinoNestObject.ObjectCriterion.[None]
                     CriterionCombo.SelectedIndex = 0
-                Case RhinoNestObject.ObjectCriterion.StartWith
+                Case RhinoNestObject.ObjectCriterion.MinimizeSizeByX
                     CriterionCombo.SelectedIndex = 1
-                Case RhinoNestObject.ObjectCriterion.EndWith
+                Case RhinoNestObject.ObjectCriterion.MinimizeSizeByY
                     CriterionCombo.SelectedIndex = 2
-                Case RhinoNestObject.ObjectCriterion.Equal
+                Case RhinoNestObject.ObjectCriterion.MinimizePerimeter
                     CriterionCombo.SelectedIndex = 3
-                Case RhinoNestObject.ObjectCriterion.Contains
+                Case RhinoNestObject.ObjectCriterion.MinimizeArea
                     CriterionCombo.SelectedIndex = 4
-                Case RhinoNestObject.ObjectCriterion.NotEqual
+                Case RhinoNestObject.ObjectCriterion.PerimeterForPairIdenticalOfRectangularHull_SearchForPair
                     CriterionCombo.SelectedIndex = 5
-                Case RhinoNestObject.ObjectCriterion.NotStartWith
+                Case RhinoNestObject.ObjectCriterion.PerimeterWithMinimalAreaOfRectangularHull_SearchForPair
                     CriterionCombo.SelectedIndex = 6
-                Case RhinoNestObject.ObjectCriterion.NotContains
+                Case RhinoNestObject.ObjectCriterion.PerimeterPairWithMinimalPerimeterOfRectangularHull_SearchForAngle
                     CriterionCombo.SelectedIndex = 7
-                Case RhinoNestObject.ObjectCriterion.NotEndWith
+                Case RhinoNestObject.ObjectCriterion.PerimeterPairWithMinimalAreaOfRectangularHull_SearchForAngle
                     CriterionCombo.SelectedIndex = 8
-                Case RhinoNestObject.ObjectCriterion.EqualString
+                Case RhinoNestObject.ObjectCriterion.OnlySearchForAngleForLattice
                     CriterionCombo.SelectedIndex = 9
-                Case RhinoNestObject.ObjectCriterion.Include
+                Case RhinoNestObject.ObjectCriterion.ConstructLatticePlacement
                     CriterionCombo.SelectedIndex = 10
-                Case RhinoNestObject.ObjectCriterion.NotEqualString
+                Case RhinoNestObject.ObjectCriterion.PerimeterForPairIdenticalOfRectangularHull_ConstructPair
                     CriterionCombo.SelectedIndex = 11
-                Case RhinoNestObject.ObjectCriterion.NotInclude
+                Case RhinoNestObject.ObjectCriterion.PerimeterWithMinimalAreaOfRectangularHull_ConstructPair
                     CriterionCombo.SelectedIndex = 12
-                Case RhinoNestObject.ObjectCriterion.Empty
+                Case RhinoNestObject.ObjectCriterion.PerimeterPairWithMinimalPerimeterOfRectangularHull_ConstructPair
                     CriterionCombo.SelectedIndex = 13
-                Case RhinoNestObject.ObjectCriterion.NotEmpty
+                Case RhinoNestObject.ObjectCriterion.PerimeterPairWithMinimalAreaOfRectangularHull_ConstructPair
                     CriterionCombo.SelectedIndex = 14
                 Case Else
                     CriterionCombo.SelectedIndex = 0

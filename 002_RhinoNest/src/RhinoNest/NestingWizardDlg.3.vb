@@ -35,8 +35,8 @@ Partial Public Class NestingWizardDlg
             get1.EnableSubObjectSelect(False)
             Dim geometryfilter(1) As IRhinoGetObject.GEOMETRY_TYPE_FILTER
             ' filter curves and block instances
-            geometryfilter(0) = IRhinoGetObject.GEOMETRY_TYPE_FILTER.geometry_type_filter_curve
-            geometryfilter(1) = IRhinoGetObject.GEOMETRY_TYPE_FILTER.geometry_type_filter_instance_reference
+            geometryfilter(0) = IRhinoGetObject.GEOMETRY_TYPE_FILTER.curve_object
+            geometryfilter(1) = IRhinoGetObject.GEOMETRY_TYPE_FILTER.instance_reference
             get1.SetGeometryFilter(geometryfilter)
             ' Lets the user end picking without selecting anything.
             get1.AcceptNothing()

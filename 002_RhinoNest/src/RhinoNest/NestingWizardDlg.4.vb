@@ -6,11 +6,6 @@ Imports CurveTools
 Namespace RhinoNest
 Partial Public Class NestingWizardDlg
     Inherits System.Windows.Forms.Form
-#Region "Variables"
-
-    Private Declare Function ReleaseCapture Lib "user32" () As Boolean
-
-#End Region
 
 #Region "Public functions"
     ''' <summary>

@@ -52,6 +52,7 @@ Partial Public Class NestingWizardDlg
 
         'Init part list
         NestedParts.Clear()
+        _currentSheet = 0
 
         Dim i As Integer = 0
         Dim count As Integer = CurveGeometryHelpers.Parts.Count - 1
@@ -317,7 +318,7 @@ Partial Public Class NestingWizardDlg
     ''' The optional default applies only when the caller leaves out the argument. With an empty
     ''' Parts list it returns False and leaves the value unassigned.
     ''' </summary>
-    Private Function GetCommonOrientation(Optional ByRef typeOrientation As RhinoNestTools.RhinoNestObject.ObjectOrientation = RhinoNestTools.RhinoNestObject.ObjectOrientation.Portrait) As Boolean
+    Private Function GetCommonOrientation(Optional ByRef typeOrientation As RhinoNestTools.RhinoNestObject.ObjectOrientation = RhinoNestTools.RhinoNestObject.ObjectOrientation.Fixed) As Boolean
         'Check if all the object have the same orientation.
         If CurveGeometryHelpers.Parts.Count = 0 Then Return False
         typeOrientation = CurveGeometryHelpers.Parts(0).Orientation
@@ -331,7 +332,7 @@ Partial Public Class NestingWizardDlg
         Return True
     End Function
 
-    Private Function GetCommonCriterion(Optional ByRef typeCriterion As RhinoNestTools.RhinoNestObject.ObjectCriterion = RhinoNestTools.RhinoNestObject.ObjectCriterion.best_Area_Usage) As Boolean
+    Private Function GetCommonCriterion(Optional ByRef typeCriterion As RhinoNestTools.RhinoNestObject.ObjectCriterion = RhinoNestTools.RhinoNestObject.ObjectCriterion.GivenOrientationAsBasicOne) As Boolean
         'Check if all the object have the same criterion.
         If CurveGeometryHelpers.Parts.Count = 0 Then Return False
         typeCriterion = CurveGeometryHelpers.Parts(0).Criterion

@@ -54,24 +54,24 @@ Partial Public Class NestingWizardDlg
             Return resultCntmnt
         End If
 
-        ' Orientation None allows no rotation, so a failed first test is final.
+        ' Orientation Fixed allows no rotation, so a failed first test is final.
         Select Case currentObb.Orientation
 
-            Case ObjectOrientation.None
+            Case ObjectOrientation.Fixed
                 Return False
 
-            Case ObjectOrientation.Front
+            Case ObjectOrientation.Mirror
                 Dim rs2 As OnXform = New OnXform()
 
                 ' Rotates about the world Z axis through the rectangle's own centre, so the
                 ' rectangle stays over the part.
                 rs2.Rotation(180 * OnUtil.On_DEGREES_TO_RADIANS, New On3dVector(0, 0, 1), nestingTester1.BoundingBox().Center())
                 nestingTester1.Transform(rs2)
-                ' Front has only this one extra try; its result falls through to the final Return.
+                ' Mirror has only this one extra try; its result falls through to the final Return.
                 resultCntmnt = FitsInsideBounds(nestingTester1.DuplicateCurve(), objRef.Curve())
 
 
-            Case ObjectOrientation.Side
+            Case ObjectOrientation.Positive90Negative90
                 Dim rs As OnXform = New OnXform()
 
                 rs.Rotation(90 * OnUtil.On_DEGREES_TO_RADIANS, New On3dVector(0, 0, 1), nestingTester1.BoundingBox().Center())
@@ -86,7 +86,7 @@ Partial Public Class NestingWizardDlg
                 Dim rs4 As Boolean = nestingTester1.Transform(rs)
                 resultCntmnt = IsCurveInside(nestingTester1.DuplicateCurve(), objRef.Curve())
 
-            Case ObjectOrientation.Orthogonals
+            Case ObjectOrientation.Angle90
                 Dim rs As OnXform = New OnXform()
 
 
@@ -102,7 +102,7 @@ Partial Public Class NestingWizardDlg
                     End If
                 Next
 
-            Case ObjectOrientation.FullHexagon
+            Case ObjectOrientation.Angle60
                 Dim rs As OnXform = New OnXform()
 
                 ' Angles accumulate here as well; each pass turns the tester on from where the
@@ -117,7 +117,7 @@ Partial Public Class NestingWizardDlg
                     End If
                 Next
 
-            Case ObjectOrientation.FullOrt_Diags
+            Case ObjectOrientation.Angle45
 
                 Dim rs As OnXform = New OnXform()
 
@@ -130,7 +130,7 @@ Partial Public Class NestingWizardDlg
                     End If
                 Next
 
-            Case ObjectOrientation.Full
+            Case ObjectOrientation.Angle30
                 Dim rs As OnXform = New OnXform()
                 For i As Integer = 0 To 11
 
@@ -143,7 +143,7 @@ Partial Public Class NestingWizardDlg
                 Next
 
 
-            Case ObjectOrientation.FullTimesTwo
+            Case ObjectOrientation.Angle15
                 Dim rs As OnXform = New OnXform()
 
                 For i As Integer = 0 To 23

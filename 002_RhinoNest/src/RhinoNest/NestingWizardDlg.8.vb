@@ -61,11 +61,11 @@ Partial Public Class NestingWizardDlg
         CurveGeometryHelpers.RunCommand(StringResources2.GetString(21755))
     End Sub
 
-    Private Sub ShowHelpFromSummary(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MainWizard.HelpButtonClick
+    Private Sub ShowHelpFromSummary(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles WizardControl.HelpButtonClick
         CurveGeometryHelpers.RunCommand(StringResources2.GetString(21755))
     End Sub
 
-    Private Sub ClearObjectsAndClose(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MainWizard.FinishButtonClick
+    Private Sub ClearObjectsAndClose(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles WizardControl.FinishButtonClick
         ' Parts is emptied before Close, so the FormClosed loop finds nothing to delete and the
         ' placed objects stay in the document. Cancel closes without clearing, so its previews are
         ' removed.
@@ -73,14 +73,14 @@ Partial Public Class NestingWizardDlg
         Close()
     End Sub
 
-    Private Sub CloseWizard(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MainWizard.CancelButtonClick
+    Private Sub CloseWizard(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles WizardControl.CancelButtonClick
         Close()
     End Sub
 
     ''' <summary>
     ''' The checks run in order, and a later match overwrites e.NewPage set by an earlier one.
     ''' </summary>
-    Private Sub HandleBeforePageChange(ByVal sender As Object, ByVal e As WizardCancelPageChangeEventArgs) Handles MainWizard.WizardPageChanging
+    Private Sub HandleBeforePageChange(ByVal sender As Object, ByVal e As WizardCancelPageChangeEventArgs) Handles WizardControl.WizardPageChanging
         If _isCancelled Then
             HandleCancellation()
         End If
@@ -182,19 +182,19 @@ Partial Public Class NestingWizardDlg
         Select Case orientation
             Case ObjectOrientation.Fixed
                 index = 0
-            Case ObjectOrientation.Orientations2
+            Case ObjectOrientation.Mirror
                 index = 1
-            Case ObjectOrientation.Orientations3
+            Case ObjectOrientation.Positive90Negative90
                 index = 2
-            Case ObjectOrientation.Orientations4
+            Case ObjectOrientation.Angle90
                 index = 3
-            Case ObjectOrientation.Orientations6
+            Case ObjectOrientation.Angle60
                 index = 4
-            Case ObjectOrientation.Orientations8
+            Case ObjectOrientation.Angle45
                 index = 5
-            Case ObjectOrientation.Orientations12
+            Case ObjectOrientation.Angle30
                 index = 6
-            Case ObjectOrientation.Orientations24
+            Case ObjectOrientation.Angle15
                 index = 7
             Case ObjectOrientation.Free
                 index = 8
@@ -204,38 +204,38 @@ Partial Public Class NestingWizardDlg
 
     ''' <summary>
     ''' The returned index must match the item order in ComboObjectCriterion. Unlisted values map to
-    ''' 0, the same as Area.
+    ''' 0, the same as GivenOrientationAsBasicOne.
     ''' </summary>
     Private Function CriterionToIndex(ByVal criterion As ObjectCriterion) As Integer
         Dim index As Integer = 0
         Select Case criterion
-            Case ObjectCriterion.Area
+            Case ObjectCriterion.GivenOrientationAsBasicOne
                 index = 0
-            Case ObjectCriterion.BoundingBoxArea
+            Case ObjectCriterion.MinimizeSizeByX
                 index = 1
-            Case ObjectCriterion.Width
+            Case ObjectCriterion.MinimizeSizeByY
                 index = 2
-            Case ObjectCriterion.Height
+            Case ObjectCriterion.MinimizePerimeter
                 index = 3
-            Case ObjectCriterion.Length
+            Case ObjectCriterion.MinimizeArea
                 index = 4
-            Case ObjectCriterion.Perimeter
+            Case ObjectCriterion.PerimeterForPairIdenticalOfRectangularHull_SearchForPair
                 index = 5
-            Case ObjectCriterion.Quantity
+            Case ObjectCriterion.PerimeterWithMinimalAreaOfRectangularHull_SearchForPair
                 index = 6
-            Case ObjectCriterion.Convexity
+            Case ObjectCriterion.PerimeterPairWithMinimalPerimeterOfRectangularHull_SearchForAngle
                 index = 7
-            Case ObjectCriterion.HoleArea
+            Case ObjectCriterion.PerimeterPairWithMinimalAreaOfRectangularHull_SearchForAngle
                 index = 8
-            Case ObjectCriterion.Priority
+            Case ObjectCriterion.OnlySearchForAngleForLattice
                 index = 9
-            Case ObjectCriterion.SelectionOrder
+            Case ObjectCriterion.ConstructLatticePlacement
                 index = 10
-            Case ObjectCriterion.Layer
+            Case ObjectCriterion.PerimeterForPairIdenticalOfRectangularHull_ConstructPair
                 index = 11
-            Case ObjectCriterion.Name
+            Case ObjectCriterion.PerimeterWithMinimalAreaOfRectangularHull_ConstructPair
                 index = 12
-            Case ObjectCriterion.Random
+            Case ObjectCriterion.PerimeterPairWithMinimalPerimeterOfRectangularHull_ConstructPair
                 index = 13
         End Select
         Return index
@@ -243,38 +243,38 @@ Partial Public Class NestingWizardDlg
 
     ''' <summary>
     ''' The returned index follows the order of the listed cases. Unlisted values map to 0, the same
-    ''' as MinLength.
+    ''' as MinX.
     ''' </summary>
     Private Function GlobalCriterionToIndex(ByVal criterion As GlobalNestingCriterion) As Integer
         Dim index As Integer = 0
         Select Case criterion
-            Case GlobalNestingCriterion.MinLength
+            Case GlobalNestingCriterion.MinX
                 index = 0
-            Case GlobalNestingCriterion.MinWidth
+            Case GlobalNestingCriterion.MinPerimeterOfNested
                 index = 1
-            Case GlobalNestingCriterion.MinArea
+            Case GlobalNestingCriterion.MinSpacerOfNested
                 index = 2
-            Case GlobalNestingCriterion.MinBoundingBox
+            Case GlobalNestingCriterion.MaxFreeSpace
                 index = 3
-            Case GlobalNestingCriterion.MaxDensity
+            Case GlobalNestingCriterion.MinLostRegions
                 index = 4
-            Case GlobalNestingCriterion.MinLengthThenWidth
+            Case GlobalNestingCriterion.LowerLeftPoint
                 index = 5
-            Case GlobalNestingCriterion.MinWidthThenLength
+            Case GlobalNestingCriterion.LowerRightPoint
                 index = 6
-            Case GlobalNestingCriterion.LeftToRight
+            Case GlobalNestingCriterion.Random
                 index = 7
-            Case GlobalNestingCriterion.BottomToTop
+            Case GlobalNestingCriterion.CenterMinAdditionXY
                 index = 8
-            Case GlobalNestingCriterion.RightToLeft
+            Case GlobalNestingCriterion.CenterMinMultiplicationXY
                 index = 9
-            Case GlobalNestingCriterion.TopToBottom
+            Case GlobalNestingCriterion.CenterMinAdditionX2Y2
                 index = 10
-            Case GlobalNestingCriterion.CenterOut
+            Case GlobalNestingCriterion.CenterMinMaxXY
                 index = 11
-            Case GlobalNestingCriterion.MinPerimeter
+            Case GlobalNestingCriterion.TryEvery
                 index = 12
-            Case GlobalNestingCriterion.Gravity
+            Case GlobalNestingCriterion.TryEveryCenter
                 index = 13
         End Select
         Return index

@@ -32,7 +32,7 @@ Partial Public Class NestingWizardDlg
 
         OrientationIndex = OrientationCombo.SelectedIndex
         _layoutCount = ComboObjectCriterion.SelectedIndex
-        _trialCount = ComboNestingCriterion.SelectedIndex
+        Criterion = CType(ComboNestingCriterion.SelectedIndex, RhinoNestTools.RhinoNestNesting.GlobalNestingCriterion)
 
         Try
             If _nestingThread IsNot Nothing Then
@@ -183,7 +183,7 @@ Partial Public Class NestingWizardDlg
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    Private Sub OnAddToNestClick(sender As Object, e As EventArgs) Handles AddToNestButton.Click
+    Private Sub OnAddToNestClick(sender As Object, e As EventArgs) Handles NextButton.Click
         Dim selectItems As ListView.SelectedListViewItemCollection = ResultsListView.SelectedItems
 
         Dim listViewItem As ListViewItem = Nothing
@@ -257,7 +257,7 @@ Partial Public Class NestingWizardDlg
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    Private Sub OnRemoveFromNestClick(sender As Object, e As EventArgs) Handles RemoveFromNestButton.Click
+    Private Sub OnRemoveFromNestClick(sender As Object, e As EventArgs) Handles PreviousButton.Click
 
         Dim selectItems As ListView.SelectedListViewItemCollection = PartsListView.SelectedItems
 
@@ -388,7 +388,7 @@ Partial Public Class NestingWizardDlg
         Return Nothing
     End Function
 
-    Private Sub OnBrowseClick(sender As Object, e As EventArgs) Handles BrowseButton.Click
+    Private Sub OnBrowseClick(sender As Object, e As EventArgs) Handles ExportButton.Click
 
         Dim openFileDialog1 As System.Windows.Forms.OpenFileDialog = New System.Windows.Forms.OpenFileDialog()
 
@@ -419,7 +419,7 @@ Partial Public Class NestingWizardDlg
         End If
     End Sub
 
-    Private Sub OnMoveUpClick(sender As Object, e As EventArgs) Handles MoveUpButton.Click
+    Private Sub OnMoveUpClick(sender As Object, e As EventArgs) Handles SaveButton.Click
 
         For i As Integer = 0 To PartsListView.SelectedItems.Count - 1
             Dim item As ListViewItem = PartsListView.Items(PartsListView.SelectedItems(i).Index)
@@ -435,7 +435,7 @@ Partial Public Class NestingWizardDlg
 
     End Sub
 
-    Private Sub OnMoveDownClick(sender As Object, e As EventArgs) Handles MoveDownButton.Click
+    Private Sub OnMoveDownClick(sender As Object, e As EventArgs) Handles ClearButton.Click
 
         For i As Integer = 0 To PartsListView.SelectedItems.Count - 1
             Dim item As ListViewItem = PartsListView.Items(PartsListView.SelectedItems(i).Index)
@@ -452,7 +452,7 @@ Partial Public Class NestingWizardDlg
     End Sub
 
     '删除零件
-    Private Sub OnResetClick(sender As Object, e As EventArgs) Handles ResetButton.Click
+    Private Sub OnResetClick(sender As Object, e As EventArgs) Handles OpenButton.Click
         For idx As Integer = 0 To CurveGeometryHelpers.Parts.Count - 1
 
 
@@ -494,7 +494,7 @@ Partial Public Class NestingWizardDlg
 
     End Sub
 
-    Private Sub OnWizardMouseClick(sender As Object, e As MouseEventArgs) Handles PickBoundaryButton.MouseDown
+    Private Sub OnWizardMouseClick(sender As Object, e As MouseEventArgs) Handles PickButton.MouseDown
         ' The dialog is hidden so the boundary can be picked in the viewport. Next is only ever
         ' enabled here and is not disabled on failure.
         Visible = False
