@@ -5,11 +5,6 @@ Imports RMA.OpenNURBS
 
 Namespace RMA.OpenNURBS
 
-    ''' <summary>The openNURBS form of an object's attributes; the document takes it as it takes its own.</summary>
-    Public Class On3dmObjectAttributes
-        Inherits IRhinoObjectAttributes
-    End Class
-
     ''' <summary>A construction plane: the plane itself.</summary>
     Public Class On3dmConstructionPlane
         Public m_plane As New OnPlane()
