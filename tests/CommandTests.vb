@@ -48,7 +48,10 @@ Public Class CommandTests
              "polyline 20,0,0 30,0,0 30,10,0 20,0,0 name=q group=G p=1")
         Dim before As List(Of String) = Host.ListText()
         Dim gated As String() = {"RhinoNestHPGLExport", "UnifyGroups", "RhinoNestImportByFile", "RhinoNestImportByFolder", "OffsetCurve",
-                                 "RhinoNestListByObjectName", "RhinoNestNameObjectsByLayerName", "exp_groups", "rhinonestOrganizeNesting", "rhinonestReducePolyline"}
+                                 "RhinoNestListByObjectName", "RhinoNestNameObjectsByLayerName", "exp_groups", "rhinonestOrganizeNesting", "rhinonestReducePolyline",
+                                 "CmdRhinoNestList", "Slice", "RhinoNestWizard", "RhinoNestRemapObj", "RhinoNestTabsByCurves", "RhinoNestSelectbySheet",
+                                 "RhinoNestRaster2Vector", "RhinoNestSheetManager"}
+        Dim formsBefore As Integer = Application.OpenForms.Count
         For Each name As String In gated
             Dim shown As Integer = 0
             WhenShown(Of LicenseSetupDlg)(Sub(dlg)
@@ -58,6 +61,11 @@ Public Class CommandTests
             Assert.False(Host.RunCommand(name), name)
             Assert.Equal(1, shown)
         Next
+        ' No dialog opened behind the refused check, and the dialog-less remap prints the word and the key instead.
+        Assert.Equal(formsBefore, Application.OpenForms.Count)
+        Dim output As String = Run("RhinoNestRemapObjNoDlg")
+        Assert.Contains("Activation" & GlobalFunction.license.ProductKey, output)
+        Assert.Contains("RhinoNestRemapObjNoDlg ended: failure", output)
         Assert.Equal(before, Host.ListText())
     End Sub
 

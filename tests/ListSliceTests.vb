@@ -41,22 +41,6 @@ Public Class ListSliceTests
     End Function
 
     <Fact>
-    Public Sub BothCommandsShowTheActivationDialogAndFail()
-        OpenDrawing("mesh 0,0,0 10,10,10")
-        For Each name As String In {"CmdRhinoNestList", "Slice"}
-            Dim shown As Integer = 0
-            WhenShown(Of LicenseSetupDlg)(Sub(d)
-                                              shown += 1
-                                              d.Close()
-                                          End Sub)
-            Assert.False(Host.RunCommand(name), name)
-            Assert.Equal(1, shown)
-        Next
-        Assert.Empty(Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f Is ListDlg OrElse TypeOf f Is SliceDlg))
-        Assert.Single(Host.Document.Objects())
-    End Sub
-
-    <Fact>
     Public Sub ListFinishGroupsEachPartWithItsNumberAtItsCentre()
         Dim dlg As ListDlg = OpenList(
             "polyline 0,0,0 40,0,0 40,20,0 0,20,0 0,0,0 name=Plate",

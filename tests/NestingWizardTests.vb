@@ -66,18 +66,6 @@ Public Class NestingWizardTests
     End Sub
 
     <Fact>
-    Public Sub WizardCommandShowsTheActivationDialogAndFails()
-        Dim activationSeen As Boolean = False
-        WhenShown(Of LicenseSetupDlg)(Sub(d)
-                                          activationSeen = True
-                                          d.Close()
-                                      End Sub)
-        Assert.False(Host.RunCommand("RhinoNestWizard"))
-        Assert.True(activationSeen)
-        Assert.Empty(Application.OpenForms.OfType(Of NestingWizardDlg)())
-    End Sub
-
-    <Fact>
     Public Sub WizardNestsThePartsOnASheetAndReportsTheRefusedNesting()
         ' a fits the 20 x 10 sheet s, c (4 x 15) only turned a quarter, d (30 x 30) not at all; g with
         ' its hole h is one part; e is open.

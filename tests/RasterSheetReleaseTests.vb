@@ -82,21 +82,6 @@ Public Class RasterSheetReleaseTests
     End Function
 
     <Fact>
-    Public Sub RasterAndSheetManagerCommandsShowTheActivationDialogAndFail()
-        For Each name As String In {"RhinoNestRaster2Vector", "RhinoNestSheetManager"}
-            Dim activationSeen As Boolean = False
-            WhenShown(Of LicenseSetupDlg)(Sub(d)
-                                              activationSeen = True
-                                              d.Close()
-                                          End Sub)
-            Assert.False(Host.RunCommand(name))
-            Assert.True(activationSeen)
-        Next
-        Assert.Empty(Application.OpenForms.OfType(Of Raster2VectorIXVANORDlg)())
-        Assert.Empty(Application.OpenForms.OfType(Of Form1)())
-    End Sub
-
-    <Fact>
     Public Sub RasterDialogTracesAnImageAndAddsTheCurvesToTheDocument()
         Dim doc As New MRhinoDoc()
         Using dlg As New Raster2VectorIXVANORDlg(doc)

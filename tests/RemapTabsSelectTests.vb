@@ -38,26 +38,6 @@ Public Class RemapTabsSelectTests
         Member(Of Button)(dlg, button).PerformClick()
     End Sub
 
-    <Fact>
-    Public Sub CommandsShowTheActivationDialogAndFail()
-        For Each name As String In {"RhinoNestRemapObj", "RhinoNestTabsByCurves", "RhinoNestSelectbySheet"}
-            Dim shown As Integer = 0
-            WhenShown(Of LicenseSetupDlg)(Sub(d)
-                                              shown += 1
-                                              d.Close()
-                                          End Sub)
-            Assert.False(Host.RunCommand(name), name)
-            Assert.Equal(1, shown)
-        Next
-        Assert.Empty(Application.OpenForms.OfType(Of RemapDlg)())
-        Assert.Empty(Application.OpenForms.OfType(Of RhinoNestTabsByCurvesDlg)())
-        Assert.Empty(Application.OpenForms.OfType(Of SelectBySheetDlg)())
-        ' The dialog-less remap prints the word and the licence's key instead.
-        Dim output As String = Run("RhinoNestRemapObjNoDlg")
-        Assert.Contains("Activation" & GlobalFunction.license.ProductKey, output)
-        Assert.Contains("RhinoNestRemapObjNoDlg ended: failure", output)
-    End Sub
-
     Private Shared Function Wizard(dlg As RemapDlg, button As String) As Button
         Return Member(Of Button)(dlg.RemapWizard, button)
     End Function
