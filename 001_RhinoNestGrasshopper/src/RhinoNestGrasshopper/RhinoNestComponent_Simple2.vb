@@ -190,7 +190,7 @@ Namespace RhinoNestGrasshopper
                 ' "orientation" user string replaces it. The integer is cast to the enum without a
                 ' range check.
                 Dim layout_winkel As RhinoNestTools.RhinoNestObject.ObjectOrientation = CType(rotationopt, RhinoNestTools.RhinoNestObject.ObjectOrientation)
-                Dim parameters As RhinoNestTools.RhinoNestObject.ObjectCriterion = RhinoNestTools.RhinoNestObject.ObjectCriterion.None
+                Dim parameters As RhinoNestTools.RhinoNestObject.ObjectCriterion = RhinoNestTools.RhinoNestObject.ObjectCriterion.GivenOrientationAsBasicOne
                 Dim querlegen As Integer = 0
 
                 Dim norocu As String = Nothing

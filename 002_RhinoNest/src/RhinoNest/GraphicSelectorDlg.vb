@@ -47,7 +47,7 @@ Public Class GraphicSelectorDlg
         OrientationCombo.Items.Add(CurveGeometryHelpers.GetLocalizedString("Graphic Orientation"))
         OrientationCombo.SelectedIndex = 0
 
-        ' These fifteen items map by position to ObjectCriterion, None at 0 through
+        ' These fifteen items map by position to ObjectCriterion, GivenOrientationAsBasicOne at 0 through
         ' PerimeterPairWithMinimalAreaOfRectangularHull_ConstructPair at 14, in ConfirmButton_Click and
         ' UpdateInputControlsDialog; reordering them changes which criterion gets saved.
         CriterionCombo.Items.Add("All Criterions")
@@ -405,7 +405,7 @@ Public Class GraphicSelectorDlg
         Dim ucriterion As RhinoNestObject.ObjectCriterion
         Select Case CriterionCombo.SelectedIndex
             Case 0
-                ucriterion = RhinoNestObject.ObjectCriterion.[None]
+                ucriterion = RhinoNestObject.ObjectCriterion.GivenOrientationAsBasicOne
             Case 1
                 ucriterion = RhinoNestObject.ObjectCriterion.MinimizeSizeByX
             Case 2
@@ -435,7 +435,7 @@ Public Class GraphicSelectorDlg
             Case 14
                 ucriterion = RhinoNestObject.ObjectCriterion.PerimeterPairWithMinimalAreaOfRectangularHull_ConstructPair
             Case Else
-                ucriterion = RhinoNestObject.ObjectCriterion.[None]
+                ucriterion = RhinoNestObject.ObjectCriterion.GivenOrientationAsBasicOne
         End Select
         Dim anObject As CurveGeometryHelpers.NestItem
         For i As Integer = 0 To lcSItemsNumbers.Count - 1
@@ -551,7 +551,7 @@ Public Class GraphicSelectorDlg
             CriterionCombo.SelectedIndex = -1
         Else
             Select Case anObject.Criterion
-                Case RhinoNestObject.ObjectCriterion.[None]
+                Case RhinoNestObject.ObjectCriterion.GivenOrientationAsBasicOne
                     CriterionCombo.SelectedIndex = 0
                 Case RhinoNestObject.ObjectCriterion.MinimizeSizeByX
                     CriterionCombo.SelectedIndex = 1

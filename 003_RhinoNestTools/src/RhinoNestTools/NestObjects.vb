@@ -103,8 +103,6 @@ Public Class RhinoNestObject
         PerimeterWithMinimalAreaOfRectangularHull_ConstructPair
         PerimeterPairWithMinimalPerimeterOfRectangularHull_ConstructPair
         PerimeterPairWithMinimalAreaOfRectangularHull_ConstructPair
-        ' No criterion asked for: the same 0 that RhinoNestComponent_Simple uses as its default.
-        None = 0
     End Enum
     ''' <summary>
     ''' The values are explicit and not consecutive, so keep them when adding or reordering members.
