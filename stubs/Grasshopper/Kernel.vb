@@ -407,20 +407,52 @@ Namespace Grasshopper.Kernel
                 Return AddParameter(param)
             End Function
 
-            Public Sub Register_BooleanParam(name As String, nickname As String, description As String)
-                Add(New Param_Boolean(), name, nickname, description, GH_ParamAccess.item)
+            Public Sub Register_BooleanParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Boolean(), name, nickname, description, access)
+            End Sub
+
+            Public Sub Register_DoubleParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Number(), name, nickname, description, access)
+            End Sub
+
+            Public Sub Register_IntegerParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Integer(), name, nickname, description, access)
+            End Sub
+
+            Public Sub Register_StringParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_String(), name, nickname, description, access)
+            End Sub
+
+            Public Sub Register_PointParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Point(), name, nickname, description, access)
+            End Sub
+
+            Public Sub Register_PlaneParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Plane(), name, nickname, description, access)
+            End Sub
+
+            Public Sub Register_BoxParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Box(), name, nickname, description, access)
+            End Sub
+
+            Public Sub Register_CurveParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Curve(), name, nickname, description, access)
+            End Sub
+
+            Public Sub Register_BRepParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Brep(), name, nickname, description, access)
+            End Sub
+
+            Public Sub Register_MeshParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Mesh(), name, nickname, description, access)
+            End Sub
+
+            Public Sub Register_GeometryParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Geometry(), name, nickname, description, access)
             End Sub
 
             Public Sub Register_BooleanParam(name As String, nickname As String, description As String, defaultValue As Boolean)
                 Add(New Param_Boolean(), name, nickname, description, GH_ParamAccess.item, defaultValue)
-            End Sub
-
-            Public Sub Register_DoubleParam(name As String, nickname As String, description As String)
-                Add(New Param_Number(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_DoubleParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
-                Add(New Param_Number(), name, nickname, description, access)
             End Sub
 
             Public Sub Register_DoubleParam(name As String, nickname As String, description As String, defaultValue As Double)
@@ -431,28 +463,12 @@ Namespace Grasshopper.Kernel
                 Add(New Param_Number(), name, nickname, description, access, defaultValue)
             End Sub
 
-            Public Sub Register_IntegerParam(name As String, nickname As String, description As String)
-                Add(New Param_Integer(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_IntegerParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
-                Add(New Param_Integer(), name, nickname, description, access)
-            End Sub
-
             Public Sub Register_IntegerParam(name As String, nickname As String, description As String, defaultValue As Integer)
                 Add(New Param_Integer(), name, nickname, description, GH_ParamAccess.item, defaultValue)
             End Sub
 
             Public Sub Register_IntegerParam(name As String, nickname As String, description As String, defaultValue As Integer, access As GH_ParamAccess)
                 Add(New Param_Integer(), name, nickname, description, access, defaultValue)
-            End Sub
-
-            Public Sub Register_StringParam(name As String, nickname As String, description As String)
-                Add(New Param_String(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_StringParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
-                Add(New Param_String(), name, nickname, description, access)
             End Sub
 
             Public Sub Register_StringParam(name As String, nickname As String, description As String, defaultValue As String)
@@ -463,69 +479,14 @@ Namespace Grasshopper.Kernel
                 Add(New Param_String(), name, nickname, description, access, defaultValue)
             End Sub
 
-            Public Sub Register_PointParam(name As String, nickname As String, description As String)
-                Add(New Param_Point(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_PointParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
-                Add(New Param_Point(), name, nickname, description, access)
-            End Sub
-
             Public Sub Register_PointParam(name As String, nickname As String, description As String, defaultValue As Point3d)
                 Add(New Param_Point(), name, nickname, description, GH_ParamAccess.item, defaultValue)
-            End Sub
-
-            Public Sub Register_PlaneParam(name As String, nickname As String, description As String)
-                Add(New Param_Plane(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_PlaneParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
-                Add(New Param_Plane(), name, nickname, description, access)
             End Sub
 
             Public Sub Register_PlaneParam(name As String, nickname As String, description As String, defaultValue As Plane)
                 Add(New Param_Plane(), name, nickname, description, GH_ParamAccess.item, defaultValue)
             End Sub
 
-            Public Sub Register_BoxParam(name As String, nickname As String, description As String)
-                Add(New Param_Box(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_BoxParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
-                Add(New Param_Box(), name, nickname, description, access)
-            End Sub
-
-            Public Sub Register_CurveParam(name As String, nickname As String, description As String)
-                Add(New Param_Curve(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_CurveParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
-                Add(New Param_Curve(), name, nickname, description, access)
-            End Sub
-
-            Public Sub Register_BRepParam(name As String, nickname As String, description As String)
-                Add(New Param_Brep(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_BRepParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
-                Add(New Param_Brep(), name, nickname, description, access)
-            End Sub
-
-            Public Sub Register_MeshParam(name As String, nickname As String, description As String)
-                Add(New Param_Mesh(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_MeshParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
-                Add(New Param_Mesh(), name, nickname, description, access)
-            End Sub
-
-            Public Sub Register_GeometryParam(name As String, nickname As String, description As String)
-                Add(New Param_Geometry(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_GeometryParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
-                Add(New Param_Geometry(), name, nickname, description, access)
-            End Sub
         End Class
 
         ''' <summary>Registers output parameters, in the order SolveInstance sets them.</summary>
@@ -566,75 +527,47 @@ Namespace Grasshopper.Kernel
                 AddParameter(param)
             End Sub
 
-            Public Sub Register_BooleanParam(name As String, nickname As String, description As String)
-                Add(New Param_Boolean(), name, nickname, description, GH_ParamAccess.item)
+            Public Sub Register_BooleanParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Boolean(), name, nickname, description, access)
             End Sub
 
-            Public Sub Register_DoubleParam(name As String, nickname As String, description As String)
-                Add(New Param_Number(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_DoubleParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
+            Public Sub Register_DoubleParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
                 Add(New Param_Number(), name, nickname, description, access)
             End Sub
 
-            Public Sub Register_IntegerParam(name As String, nickname As String, description As String)
-                Add(New Param_Integer(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_IntegerParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
+            Public Sub Register_IntegerParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
                 Add(New Param_Integer(), name, nickname, description, access)
             End Sub
 
-            Public Sub Register_StringParam(name As String, nickname As String, description As String)
-                Add(New Param_String(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_StringParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
+            Public Sub Register_StringParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
                 Add(New Param_String(), name, nickname, description, access)
             End Sub
 
-            Public Sub Register_PointParam(name As String, nickname As String, description As String)
-                Add(New Param_Point(), name, nickname, description, GH_ParamAccess.item)
+            Public Sub Register_PointParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Point(), name, nickname, description, access)
             End Sub
 
-            Public Sub Register_PlaneParam(name As String, nickname As String, description As String)
-                Add(New Param_Plane(), name, nickname, description, GH_ParamAccess.item)
+            Public Sub Register_PlaneParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Plane(), name, nickname, description, access)
             End Sub
 
-            Public Sub Register_BoxParam(name As String, nickname As String, description As String)
-                Add(New Param_Box(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_BoxParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
+            Public Sub Register_BoxParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
                 Add(New Param_Box(), name, nickname, description, access)
             End Sub
 
-            Public Sub Register_CurveParam(name As String, nickname As String, description As String)
-                Add(New Param_Curve(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_CurveParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
+            Public Sub Register_CurveParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
                 Add(New Param_Curve(), name, nickname, description, access)
             End Sub
 
-            Public Sub Register_BRepParam(name As String, nickname As String, description As String)
-                Add(New Param_Brep(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_BRepParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
+            Public Sub Register_BRepParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
                 Add(New Param_Brep(), name, nickname, description, access)
             End Sub
 
-            Public Sub Register_MeshParam(name As String, nickname As String, description As String)
-                Add(New Param_Mesh(), name, nickname, description, GH_ParamAccess.item)
+            Public Sub Register_MeshParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
+                Add(New Param_Mesh(), name, nickname, description, access)
             End Sub
 
-            Public Sub Register_GeometryParam(name As String, nickname As String, description As String)
-                Add(New Param_Geometry(), name, nickname, description, GH_ParamAccess.item)
-            End Sub
-
-            Public Sub Register_GeometryParam(name As String, nickname As String, description As String, access As GH_ParamAccess)
+            Public Sub Register_GeometryParam(name As String, nickname As String, description As String, Optional access As GH_ParamAccess = GH_ParamAccess.item)
                 Add(New Param_Geometry(), name, nickname, description, access)
             End Sub
         End Class
