@@ -18,7 +18,7 @@ Public Class NestingWizardTests
     Public Sub New()
         ClearLicenseRegistry()
         GlobalFunction.license = New RhinoNestTools.License()
-        ' The plug-in's settings as a user who has run the wizard's Start before: the delete-originals
+        ' The plug-in's settings as a user who has run the wizard's Start before: the flip
         ' setting is there (its default is a hidden string, which does not read as True or False).
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("43913", False)
         CurveGeometryHelpers.ReadSetting("CHECKUPDATES")
@@ -138,6 +138,23 @@ Public Class NestingWizardTests
             Assert.True(wizard.IsDisposed)
             Assert.Empty(CurveGeometryHelpers.Parts)
             Assert.Equal(6, Host.Document.Objects().Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OptionsPageCombosGiveEveryPartTheChosenOrientationAndCriterion()
+        OpenDrawing("polyline 0,0,0 20,0,0 20,70,0 0,70,0 0,0,0 name=a", "polyline 30,0,0 40,0,0 40,5,0 30,5,0 30,0,0 name=b")
+        Using wizard As NestingWizardDlg = OpenWizard("a b", "")
+            ClickNext(wizard)
+            ClickNext(wizard)
+            wizard.SheetHeightNumeric.Value = 100
+            wizard.HeightInput.Value = 60
+            ClickNext(wizard)
+            Assert.Same(wizard.OptionsPage, wizard.WizardControl.SelectedPage)
+            wizard.OrientationCombo.SelectedIndex = 3
+            wizard.ComboObjectCriterion.SelectedIndex = 4
+            Assert.Equal(2, CurveGeometryHelpers.Parts.Count)
+            Assert.All(CurveGeometryHelpers.Parts, Sub(p) Assert.Equal({"Angle90", "MinimizeArea"}, {p.Orientation.ToString(), p.Criterion.ToString()}))
         End Using
     End Sub
 

@@ -334,6 +334,12 @@ Namespace RhinoHost
             Return True
         End Function
 
+        ''' <summary>An error thrown in a plug-in's window: reported as the CAD program does, and the prompt goes on.</summary>
+        Public Sub ReportWindowError(sender As Object, e As ThreadExceptionEventArgs)
+            PrintLine(String.Format("Error: {0}: {1}", e.Exception.GetType().Name, e.Exception.Message))
+            If Not m_busy Then ShowPrompt()
+        End Sub
+
         ' ---- the host's own commands ----
 
         ''' <summary>Reads a drawing: into an emptied document (Open) or added to it (Import).</summary>

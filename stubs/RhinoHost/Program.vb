@@ -34,12 +34,14 @@ Namespace RhinoHost
             Dim input As New IO.StreamReader(Console.OpenStandardInput())
 
             Application.EnableVisualStyles()
+            Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
             Dim mainWindow As New Form With {.Text = "RhinoHost", .ShowInTaskbar = False}
             Dim handle As IntPtr = mainWindow.Handle
             Dim host As New Host(mainWindow, Console.IsInputRedirected, timeout)
             RMA.Rhino.RhUtil.RhinoApp().Print("RhinoHost: the CAD program's stand-in. Type Commands for the command list, Exit to quit." & vbLf)
             host.LoadPlugIns()
             If drawing IsNot Nothing Then host.OpenFile(drawing, True)
+            AddHandler Application.ThreadException, AddressOf host.ReportWindowError
             host.StartReading(input)
             host.ShowPrompt()
             Dim timer As New Timer With {.Interval = 20}

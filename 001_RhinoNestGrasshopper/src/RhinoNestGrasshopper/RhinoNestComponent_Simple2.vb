@@ -229,10 +229,10 @@ Namespace RhinoNestGrasshopper
                     Next
                     If getContourFromMesh(objbrepmesh, contour) = False Then Continue For
 
-                    norocu = objbrepmesh.GetUserString("copy")
-                    orientatocu = objbrepmesh.GetUserString("orientation")
-                    querlegenocu = objbrepmesh.GetUserString("querlegen")
-                    priorocu = objbrepmesh.GetUserString("prior")
+                    norocu = obj_brep.GetUserString("copy")
+                    orientatocu = obj_brep.GetUserString("orientation")
+                    querlegenocu = obj_brep.GetUserString("querlegen")
+                    priorocu = obj_brep.GetUserString("prior")
                 End If
 
                 If String.IsNullOrEmpty(norocu) = False Then

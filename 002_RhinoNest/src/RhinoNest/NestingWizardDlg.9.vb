@@ -168,6 +168,20 @@ Partial Public Class NestingWizardDlg
 
     End Sub
 
+    Private Sub OnOrientationChanged(sender As Object, e As EventArgs) Handles OrientationCombo.SelectedIndexChanged
+        ' The combo's items are the orientations themselves.
+        If _isNesting Then ApplyOrientationToAll(OrientationCombo.SelectedItem)
+    End Sub
+
+    Private Sub OnObjectCriterionChanged(sender As Object, e As EventArgs) Handles ComboObjectCriterion.SelectedIndexChanged
+        If Not _isNesting Then Return
+        For index As Integer = 0 To CurveGeometryHelpers.Parts.Count - 1
+            Dim item As CurveGeometryHelpers.NestItem = CurveGeometryHelpers.Parts(index)
+            item.Criterion = ComboObjectCriterion.SelectedItem
+            CurveGeometryHelpers.Parts(index) = item
+        Next
+    End Sub
+
     ''' <summary>
     ''' 初始化零件排版边界
     ''' </summary>

@@ -346,7 +346,7 @@ Public Class RhinoNestRemapObjNoDialog
                 xform1.Translation(spaceVector)
                 Dim objRef As New MRhinoObjRef(transedObject)
                 transedObject = Nothing
-                transedObject = RhUtil.RhinoApp.ActiveDoc.TransformObject(objRef, xform1, boolAsCommand.Value)
+                transedObject = RhUtil.RhinoApp.ActiveDoc.TransformObject(objRef, xform1)
                 If IsNothing(transedObject) Then Continue For
                 endPoint = New On3dPoint(transedObject.BoundingBox.m_max.x, transedObject.BoundingBox.m_min.y, 0.0)
 
@@ -354,12 +354,13 @@ Public Class RhinoNestRemapObjNoDialog
                 If groupList IsNot Nothing Then
                     For jj As Integer = 0 To groupList.Length - 1
                         objRef = New MRhinoObjRef(groupList(jj))
+                        If objRef.m_uuid = singleObjectReference.m_uuid Then Continue For
                         ' Group members get the same two transforms as the curve, so they keep
                         ' their position relative to it.
                         transedObject = RhUtil.RhinoApp.ActiveDoc.TransformObject(objRef, xform, boolAsCommand.Value)
                         If IsNothing(transedObject) Then Continue For
                         objRef = New MRhinoObjRef(transedObject)
-                        Dim transedText1 As MRhinoObject = RhUtil.RhinoApp.ActiveDoc.TransformObject(objRef, xform1, boolAsCommand.Value)
+                        Dim transedText1 As MRhinoObject = RhUtil.RhinoApp.ActiveDoc.TransformObject(objRef, xform1)
                     Next
                 End If
 
@@ -482,6 +483,7 @@ Public Class RhinoNestRemapObjNoDialog
                     'it means this is a group. move all the member to the same plane as main face
                     For jj As Integer = 0 To groupList.Length - 1
                         singleObjectReference = New MRhinoObjRef(groupList(jj))
+                        If singleObjectReference.m_uuid = groupObject.Object(ii).m_uuid Then Continue For
 
                         transedObject = RhUtil.RhinoApp.ActiveDoc.TransformObject(singleObjectReference, recXform, boolAsCommand.Value)
                         If IsNothing(transedObject) Then Continue For

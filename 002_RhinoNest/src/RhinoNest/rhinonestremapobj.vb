@@ -156,7 +156,7 @@ Public Class RhinoNestRemapObj
                 Dim objref2 As New MRhinoObjRef(obj_ref)
 
                 obj_ref = Nothing
-                obj_ref = RhUtil.RhinoApp().ActiveDoc().TransformObject(objref2, mvtf, bCopy.Value)
+                obj_ref = RhUtil.RhinoApp().ActiveDoc().TransformObject(objref2, mvtf)
                 If obj_ref Is Nothing Then
                     Continue For
                 End If
@@ -179,7 +179,7 @@ Public Class RhinoNestRemapObj
                         If obj_ref Is Nothing Then
                             Continue For
                         End If
-                        RhUtil.RhinoApp().ActiveDoc().TransformObject(New MRhinoObjRef(obj_ref), mvtf, bCopy.Value)
+                        RhUtil.RhinoApp().ActiveDoc().TransformObject(New MRhinoObjRef(obj_ref), mvtf)
 
                     Next
                 End If
