@@ -69,24 +69,6 @@ Namespace RMA.OpenNURBS
     Public Class OnNurbsSurface
         Inherits OnSurface
 
-        Friend Overrides Function SurfaceIsPlanar(plane As OnPlane, tolerance As Double) As Boolean
-            Return False
-        End Function
-        Friend Overrides Function SurfaceArea(mp As OnMassProperties) As Boolean
-            Return False
-        End Function
-        Public Overrides Function GetClosestPoint(point As IOn3dPoint, ByRef u As Double, ByRef v As Double, Optional maximumDistance As Double = 0) As Boolean
-            Return False
-        End Function
-        Public Overrides Function PointAt(u As Double, v As Double) As On3dPoint
-            Return Nothing
-        End Function
-        Public Overrides Function NormalAt(u As Double, v As Double) As On3dVector
-            Return Nothing
-        End Function
-        Public Overrides Function CreateMesh(parameters As IOnMeshParameters, mesh As OnMesh) As OnMesh
-            Return Nothing
-        End Function
         Public Overrides Function DuplicateSurface() As OnSurface
             Return New OnNurbsSurface()
         End Function
@@ -95,9 +77,6 @@ Namespace RMA.OpenNURBS
         End Function
         Public Overrides Function Transform(xform As OnXform) As Boolean
             Return True
-        End Function
-        Friend Overrides Function DuplicateGeometry() As OnGeometry
-            Return New OnNurbsSurface()
         End Function
     End Class
 

@@ -173,19 +173,11 @@ Namespace RMA.OpenNURBS
         Public m_F As New OnBrepFaceArray()
 
         Public Overrides Function BoundingBox() As OnBoundingBox
-            Dim box As New OnBoundingBox()
-            For Each f As OnBrepFace In m_F
-                For Each p As On3dPoint In f.m_loop
-                    box.Set(p, True)
-                Next
-            Next
-            Return box
+            Return OnBoundingBox.Of3dPoints(m_F.SelectMany(Function(f) f.m_loop))
         End Function
         Public Overrides Function Transform(xform As OnXform) As Boolean
             For Each f As OnBrepFace In m_F
-                For i As Integer = 0 To f.m_loop.Count - 1
-                    f.m_loop(i) = xform.Apply(f.m_loop(i))
-                Next
+                f.Transform(xform)
             Next
             Return True
         End Function

@@ -94,13 +94,29 @@ Namespace RMA.OpenNURBS
             Return SurfaceArea(mp)
         End Function
 
-        Friend MustOverride Function SurfaceIsPlanar(plane As OnPlane, tolerance As Double) As Boolean
-        Friend MustOverride Function SurfaceArea(mp As OnMassProperties) As Boolean
-        Public MustOverride Function GetClosestPoint(point As IOn3dPoint, ByRef u As Double, ByRef v As Double, Optional maximumDistance As Double = 0) As Boolean
-        Public MustOverride Function PointAt(u As Double, v As Double) As On3dPoint
-        Public MustOverride Function NormalAt(u As Double, v As Double) As On3dVector
-        Public MustOverride Function CreateMesh(parameters As IOnMeshParameters, mesh As OnMesh) As OnMesh
+        ' A surface without a face of its own fails every query below; a brep face answers them.
+        Friend Overridable Function SurfaceIsPlanar(plane As OnPlane, tolerance As Double) As Boolean
+            Return False
+        End Function
+        Friend Overridable Function SurfaceArea(mp As OnMassProperties) As Boolean
+            Return False
+        End Function
+        Public Overridable Function GetClosestPoint(point As IOn3dPoint, ByRef u As Double, ByRef v As Double, Optional maximumDistance As Double = 0) As Boolean
+            Return False
+        End Function
+        Public Overridable Function PointAt(u As Double, v As Double) As On3dPoint
+            Return Nothing
+        End Function
+        Public Overridable Function NormalAt(u As Double, v As Double) As On3dVector
+            Return Nothing
+        End Function
+        Public Overridable Function CreateMesh(parameters As IOnMeshParameters, mesh As OnMesh) As OnMesh
+            Return Nothing
+        End Function
         Public MustOverride Function DuplicateSurface() As OnSurface
+        Friend Overrides Function DuplicateGeometry() As OnGeometry
+            Return DuplicateSurface()
+        End Function
 
         Public Function EvNormal(u As Double, v As Double, ByRef normal As On3dVector) As Boolean
             Dim n As On3dVector = NormalAt(u, v)
@@ -196,9 +212,6 @@ Namespace RMA.OpenNURBS
             Next
             Return True
         End Function
-        Friend Overrides Function DuplicateGeometry() As OnGeometry
-            Return DuplicateSurface()
-        End Function
         Public Overrides Function BrepForm() As OnBrep
             Dim b As New OnBrep()
             b.AddFace(m_loop.ToArray())
@@ -243,24 +256,6 @@ Namespace RMA.OpenNURBS
         Friend m_profile As New List(Of On3dPoint)
         Friend m_path As On3dVector
 
-        Friend Overrides Function SurfaceIsPlanar(plane As OnPlane, tolerance As Double) As Boolean
-            Return False
-        End Function
-        Friend Overrides Function SurfaceArea(mp As OnMassProperties) As Boolean
-            Return False
-        End Function
-        Public Overrides Function GetClosestPoint(point As IOn3dPoint, ByRef u As Double, ByRef v As Double, Optional maximumDistance As Double = 0) As Boolean
-            Return False
-        End Function
-        Public Overrides Function PointAt(u As Double, v As Double) As On3dPoint
-            Return Nothing
-        End Function
-        Public Overrides Function NormalAt(u As Double, v As Double) As On3dVector
-            Return Nothing
-        End Function
-        Public Overrides Function CreateMesh(parameters As IOnMeshParameters, mesh As OnMesh) As OnMesh
-            Return Nothing
-        End Function
         Public Overrides Function DuplicateSurface() As OnSurface
             Return New OnExtrusionSurface With {.m_profile = m_profile.Select(Function(p) New On3dPoint(p)).ToList(), .m_path = New On3dVector(m_path)}
         End Function
@@ -274,9 +269,6 @@ Namespace RMA.OpenNURBS
             Next
             m_path = tip - m_profile(0)
             Return True
-        End Function
-        Friend Overrides Function DuplicateGeometry() As OnGeometry
-            Return DuplicateSurface()
         End Function
         Public Overrides Function BrepForm() As OnBrep
             Dim b As New OnBrep()
