@@ -50,21 +50,6 @@ Public Class NestingWizardTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Answers the next file dialog (Mono's own window) with a full path.</summary>
-    Private Shared Sub AnswerFileDialog(fileName As String)
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                       If f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" AndAlso f.Visible Then
-                                           timer.Stop()
-                                           f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = fileName
-                                           DirectCast(f.AcceptButton, Button).PerformClick()
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-    End Sub
-
     <Fact>
     Public Sub WizardNestsThePartsOnASheetAndReportsTheRefusedNesting()
         ' a fits the 20 x 10 sheet s, c (4 x 15) only turned a quarter, d (30 x 30) not at all; g with

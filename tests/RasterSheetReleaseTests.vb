@@ -23,22 +23,6 @@ Public Class RasterSheetReleaseTests
         CurveGeometryHelpers.ReadSetting("CHECKUPDATES")
     End Sub
 
-    ''' <summary>Answers the next file dialog (Mono's own window) with a full path.</summary>
-    Private Shared Sub AnswerFileDialog(fileName As String)
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                       If f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" AndAlso f.Visible Then
-                                           timer.Stop()
-                                           Dim name As ComboBox = f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList)
-                                           name.Text = fileName
-                                           DirectCast(f.AcceptButton, Button).PerformClick()
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-    End Sub
-
     ''' <summary>Closes the next message box and hands back its text.</summary>
     Private Shared Function CloseMessageBox() As Func(Of String)
         Dim text As String = Nothing

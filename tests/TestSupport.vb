@@ -47,6 +47,22 @@ Public Module TestSupport
         timer.Start()
     End Sub
 
+    ''' <summary>Answers the next file dialog (Mono's own window) with a full path.</summary>
+    Public Sub AnswerFileDialog(fileName As String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                       If f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" AndAlso f.Visible Then
+                                           timer.Stop()
+                                           Dim name As ComboBox = f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList)
+                                           name.Text = fileName
+                                           DirectCast(f.AcceptButton, Button).PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
+
     ''' <summary>Empties the licence's registry key, as on a machine that never ran the plug-in.</summary>
     Public Sub ClearLicenseRegistry()
         Registry.CurrentUser.DeleteSubKeyTree(LicenseRegistryPath, False)
