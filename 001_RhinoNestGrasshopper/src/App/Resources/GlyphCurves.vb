@@ -127,10 +127,12 @@ Module GlyphCurves
             font = New System.Drawing.Font("SimSun", height, System.Drawing.FontStyle.Regular)
         Catch ex As Exception
             Dim result As MsgBoxResult = MsgBox("The SimSun font does not exists on this system and is used for text rendering.", MsgBoxStyle.Critical, "Error")
+            path.Dispose()
             Return False
         End Try
 
         Call path.AddString(text, font.FontFamily, font.Style, font.Size, New System.Drawing.Point(0, 0), System.Drawing.StringFormat.GenericDefault)
+        font.Dispose()
 
         Dim points As New List(Of Rhino.Geometry.Point2d)
         Dim startPoint As New Rhino.Geometry.Point2d
@@ -142,6 +144,7 @@ Module GlyphCurves
         Dim segments As New List(Of Rhino.Geometry.Curve)
         Dim otherCurves As New List(Of Rhino.Geometry.Curve)
         If path.PathPoints Is Nothing Then
+            path.Dispose()
             Return False
         Else
             For index = 0 To path.PathPoints.Length - 1
@@ -240,9 +243,12 @@ Module GlyphCurves
                             points.Add(New Rhino.Geometry.Point2d(pathPoint.X, pathPoint.Y))
                         End If
 
-                        If ((path.PathTypes(index).ToString() = "CloseSubpath") Or (path.PathTypes(index).ToString() = "CloseFigure") Or (path.PathTypes(index).ToString() = "LineSubpath")) Then
-                            points.Add(points(0))
+                        If (path.PathTypes(index) And &H80) <> 0 Then
+                            points.Add(startPoint)
                             If (points.Count = 2) Then
+                                If points(0) <> points(1) Then
+                                    segments.Add(New Rhino.Geometry.LineCurve(New Rhino.Geometry.Point3d(points(0).X, points(0).Y, 0), New Rhino.Geometry.Point3d(points(1).X, points(1).Y, 0)))
+                                End If
                                 points.Clear()
                             End If
                         End If
@@ -302,6 +308,7 @@ Module GlyphCurves
             Next
 
             textCurves = centeredCurves.ToArray()
+            path.Dispose()
 
             Return True
 
