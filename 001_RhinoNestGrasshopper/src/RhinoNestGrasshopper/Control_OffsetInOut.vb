@@ -130,11 +130,11 @@ Public Class Control_OffsetInOut
                 ' positive distance goes.
                 l_Plane.Origin = l_Curve.GetBoundingBox(True).Center
 
-                t_offCurve_In1 = l_Curve.Offset(l_Plane, l_Offset_In1, l_Tolerance, CurveOffsetCornerStyle.Sharp)
-                l_OffCurve_In = l_Curve.Offset(l_Plane, -l_Offset_In1, l_Tolerance, CurveOffsetCornerStyle.Sharp)
+                t_offCurve_In1 = If(l_Curve.Offset(l_Plane, l_Offset_In1, l_Tolerance, CurveOffsetCornerStyle.Sharp), New Curve() {})
+                l_OffCurve_In = If(l_Curve.Offset(l_Plane, -l_Offset_In1, l_Tolerance, CurveOffsetCornerStyle.Sharp), New Curve() {})
 
-                t_offCurve_Out1 = l_Curve.Offset(l_Plane, l_Offset_Out1, l_Tolerance, CurveOffsetCornerStyle.Sharp)
-                l_OffCurve_Out = l_Curve.Offset(l_Plane, -l_Offset_Out1, l_Tolerance, CurveOffsetCornerStyle.Sharp)
+                t_offCurve_Out1 = If(l_Curve.Offset(l_Plane, l_Offset_Out1, l_Tolerance, CurveOffsetCornerStyle.Sharp), New Curve() {})
+                l_OffCurve_Out = If(l_Curve.Offset(l_Plane, -l_Offset_Out1, l_Tolerance, CurveOffsetCornerStyle.Sharp), New Curve() {})
                 ' Length here is the number of pieces each offset returns, not curve length. The
                 ' In side with more pieces is kept, and the Out offset is taken on the opposite
                 ' side.
