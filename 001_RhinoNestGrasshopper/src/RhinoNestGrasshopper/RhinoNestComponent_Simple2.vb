@@ -222,6 +222,7 @@ Namespace RhinoNestGrasshopper
                     ' The render meshes of all faces are joined into one mesh so a single outline
                     ' can be taken.
                     Dim obj_brep_meshes As Mesh() = Rhino.Geometry.Mesh.CreateFromBrep(obj_brep)
+                    If obj_brep_meshes Is Nothing Then Continue For
                     Dim objbrepmesh As New Rhino.Geometry.Mesh
 
                     For Each x As Mesh In obj_brep_meshes

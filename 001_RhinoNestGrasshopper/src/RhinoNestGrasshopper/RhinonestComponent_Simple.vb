@@ -217,6 +217,7 @@ Public Class RhinoNestComponent_Simple
 
                 'http://developer.rhino3d.com/guides/opennurbs/intersect-mesh-and-plane/mesh.html
                 Dim mesharray = Mesh.CreateFromBrep(brp)
+                If mesharray Is Nothing Then Continue For
 
                 ' Meshes from every brep face are joined, so a single outline is taken over the
                 ' whole solid.
@@ -403,7 +404,7 @@ Public Class RhinoNestComponent_Simple
                         End If
 
                     Catch ex As Exception
-
+                        Me.AddRuntimeMessage(GH_RuntimeMessageLevel.Warning, ex.Message)
                     End Try
 
                     report_list.Add(itemNest)
