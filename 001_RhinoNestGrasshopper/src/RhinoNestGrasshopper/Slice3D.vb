@@ -133,8 +133,8 @@ Public Class Control_Slice3D
         If _solid Is Nothing Then Return False
         solid_BoundingBox = _solid.GetBoundingBox(_basePlane)
 
-        Dim minP As Point3d = New Point3d(solid_BoundingBox.Center.X, solid_BoundingBox.Center.Y, solid_BoundingBox.Min.Z)
-        Dim maxP As Point3d = New Point3d(solid_BoundingBox.Center.X, solid_BoundingBox.Center.Y, solid_BoundingBox.Max.Z)
+        Dim minP As Point3d = _basePlane.PointAt(solid_BoundingBox.Center.X, solid_BoundingBox.Center.Y, solid_BoundingBox.Min.Z)
+        Dim maxP As Point3d = _basePlane.PointAt(solid_BoundingBox.Center.X, solid_BoundingBox.Center.Y, solid_BoundingBox.Max.Z)
 
         Dim unix As Vector3d = _basePlane.Normal
         unix.Unitize()
@@ -173,9 +173,10 @@ Public Class Control_Slice3D
             ' swept upward by one layer height.
             rcurves = Brep.CreateContourCurves(_solid, aPlane)
 
-            sliceCubeBySize(rcurves, aPlane, unix * u, slicedCubes)
+            If sliceCubeBySize(rcurves, aPlane, unix * u, slicedCubes) AndAlso slicedCubes IsNot Nothing Then
 
-            solidIsSliced.AddRange(slicedCubes)
+                solidIsSliced.AddRange(slicedCubes)
+            End If
 
 
         Next
@@ -289,8 +290,10 @@ Public Class Control_Slice3D
                 bu.AddRange(slicedCubesList(i))
                 rbrep = Brep.CreateBooleanUnion(bu, 0.01)
             End If
+            If rbrep Is Nothing Then Return False
             If slicedCubesList.Count > i + 1 Then
                 rbrep = Brep.CreateBooleanDifference(rbrep, slicedCubesList(i + 1), 0.01)
+                If rbrep Is Nothing Then Return False
             End If
 
         Next
