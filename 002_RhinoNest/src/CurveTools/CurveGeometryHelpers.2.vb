@@ -356,8 +356,7 @@ Namespace CurveTools
         Dim evaluated As Boolean = curve.EvTangent(parameter, curvePoint, tangent)
         Dim sideVector As RMA.OpenNURBS.On3dVector = RMA.OpenNURBS.OnUtil.ON_CrossProduct(tangent, plane.Normal)
         Dim unitized As Boolean = sideVector.Unitize
-        ' Each call also adds a point object at the result to the active document.
-        Dim pointObject As RMA.Rhino.MRhinoPointObject = RMA.Rhino.RhUtil.RhinoApp.ActiveDoc.AddPointObject(curvePoint - sideVector)
+
         ' The point lies one unit from the curve, against the cross product of tangent and normal.
         ' It is not checked against the curve.
         point = curvePoint - sideVector
