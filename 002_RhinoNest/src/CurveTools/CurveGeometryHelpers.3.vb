@@ -338,6 +338,7 @@ Partial Module CurveGeometryHelpers
         diagonalLength = combinedBox.Diagonal.Length()
 
         '修改第一条线方向的长度
+        lineDirection.Unitize()
         lineDirection = lineDirection * diagonalLength
         firstStart = New On3dPoint(firstOffsetCurve.PointAtStart())
         firstEnd = New On3dPoint(firstOffsetCurve.PointAtEnd())
@@ -507,6 +508,7 @@ Partial Module CurveGeometryHelpers
         diagonalLength = combinedBox.Diagonal.Length()
 
         '修改第一条线方向的长度
+        lineDirection.Unitize()
         lineDirection = lineDirection * diagonalLength
         firstStart = New On3dPoint(firstOffsetCurve.PointAtStart())
         firstEnd = New On3dPoint(firstOffsetCurve.PointAtEnd())
