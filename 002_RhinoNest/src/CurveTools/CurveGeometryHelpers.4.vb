@@ -67,6 +67,7 @@ Namespace CurveTools
 
 
             '初始直线长获取以后，转化为向量。
+            direction.Unitize()
             direction = direction * diagonalLength
 
             Dim leftStart As RMA.OpenNURBS.On3dPoint
@@ -83,9 +84,8 @@ Namespace CurveTools
             Dim endShift As RMA.OpenNURBS.OnXform
             startShift = New RMA.OpenNURBS.OnXform
             endShift = New RMA.OpenNURBS.OnXform
-            ' direction still has the length of the base line, since only its copy was unitized.
-            ' Each shift is therefore base-line length times the box diagonal, e.g. 2 × 50 = 100
-            ' units. Start points move past the first curve; end points move back past the base
+            ' direction is unitized before scaling, so each shift is the box diagonal length,
+            ' e.g. 50 units. Start points move past the first curve; end points move back past the base
             ' point.
             startShift.Translation(direction)
             direction.Reverse()
@@ -227,8 +227,8 @@ Namespace CurveTools
             End If
 
             Dim trimmed As Boolean = workCurve.Trim(trimInterval)
-            ' trimmedCurve is set whether or not Trim succeeded. On failure it is the whole copy
-            ' with its moved seam.
+            If Not trimmed Then Return False
+            ' trimmedCurve is set only when Trim succeeded.
             trimmedCurve = workCurve.DuplicateCurve()
 
             If trimmedCurve Is Nothing Then Return False
