@@ -114,6 +114,7 @@ Partial Module CurveGeometryHelpers
             End If
             index += 1
         Loop
+        Return True
     End Function
 
     ''' <summary>
@@ -203,7 +204,7 @@ Partial Module CurveGeometryHelpers
         Dim cPlane As New RMA.OpenNURBS.OnPlane
         RMA.Rhino.RhUtil.RhinoApp.ActiveDoc.ActiveConstructionPlane(cPlane)
         Dim startCorner As New RMA.OpenNURBS.On3dPoint(cPlane.origin)
-        Dim nextCorner As New RMA.OpenNURBS.On3dPoint(cPlane.origin)
+        Dim nextCorner As New RMA.OpenNURBS.On3dPoint(cPlane.origin.x, cPlane.origin.y, 0.0)
         ' Each top-level group is placed once, even when several of its curves are in partRefs.
         Dim handledGroups As New List(Of Integer)
         For i As Integer = 0 To partRefs.Count - 1
@@ -243,8 +244,7 @@ Partial Module CurveGeometryHelpers
             If movedObject Is Nothing Then
                 Continue For
             End If
-            ' z is set to 0 so the offset only shifts the part within the plane's x and y, apart
-            ' from the origin's own z.
+            ' z is set to 0 so the offset only shifts the part within the plane's x and y.
             corner = New RMA.OpenNURBS.On3dPoint(movedObject.BoundingBox.m_min.x, movedObject.BoundingBox.m_min.y, 0.0)
             startCorner = corner
             Dim offset As New RMA.OpenNURBS.On3dVector(nextCorner - startCorner)
@@ -314,6 +314,7 @@ Partial Module CurveGeometryHelpers
                 Next
             End If
         Next
+        Return True
     End Function
 
     ''' <summary>
