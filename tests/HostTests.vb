@@ -134,5 +134,7 @@ Public Class HostTests
         Assert.True(CurveGeometryHelpers.CreatePlaneAnnotation(plane, "P2", 3, 90, text))
         Assert.Equal("P2", text.String())
         Assert.Equal(1.0, text.Plane().xaxis.y, 6)
+        ' The caller's plane is left unturned for its next label.
+        Assert.Equal(1.0, plane.xaxis.x, 6)
     End Sub
 End Class

@@ -102,7 +102,7 @@ Partial Module CurveGeometryHelpers
             Dim mm_ok As Boolean = RhUtil.RhinoApp.ActiveDoc.ModifyObjectAttributes(x_obj, obj_att)
 
             ' 加入參與實體
-            CreatedObjects.Add(x_obj)
+            If Not 加入群組 Then CreatedObjects.Add(x_obj)
         End If
 
         ' 若要加入群組
@@ -112,6 +112,8 @@ Partial Module CurveGeometryHelpers
             x_obj = New MRhinoObjRef(團試文字點)
             Dim modify_ok As Boolean = RhUtil.RhinoApp.ActiveDoc.ModifyObjectAttributes(x_obj, add_att)
             CreatedObjects.Add(x_obj)
+        ElseIf 圖層 Is Nothing Then
+            CreatedObjects.Add(New MRhinoObjRef(團試文字點))
         End If
         Return True
     End Function
@@ -185,8 +187,8 @@ Partial Module CurveGeometryHelpers
         Dim 基準點 As On3dPoint = 物件.BoundingBox.Center
         文字點.SetPoint(基準點)
         ' The number fills {0} and the text is appended to the format string, so number 3 and text
-        ' "A" give "第 3 號物件A"; braces in the text are read as format items.
-        Dim msg As String = String.Format("第 {0} 號物件" + 文字內容, 編號)
+        ' "A" give "第 3 號物件A"; braces in the text are kept as they are.
+        Dim msg As String = String.Format("第 {0} 號物件", 編號) + 文字內容
         文字點.SetTextString(msg)
         ' 建立文字點物件
         Dim 團試文字點 As New MRhinoTextDot
@@ -202,6 +204,7 @@ Partial Module CurveGeometryHelpers
         ' The angle is in degrees and turns the plane about its own normal through its origin, so
         ' 90 makes the text run along the plane's former y axis.
         xform.Rotation(角度 * OnUtil.On_DEGREES_TO_RADIANS, 平面.Normal, 平面.origin)
+        平面 = New OnPlane(平面)
         Dim o_rc As Boolean = 平面.Transform(xform)
         Dim b As Boolean = False
         Dim i As Boolean = False
