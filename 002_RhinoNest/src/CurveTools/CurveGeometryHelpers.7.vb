@@ -28,19 +28,21 @@ Namespace CurveTools
                 textFont = New Font(StringResources2.GetString(44347), CSng(textSize), FontStyle.Regular)
             Catch ex As Exception
                 MsgBox(StringResources2.GetString(44368), MsgBoxStyle.Critical, StringResources2.GetString(8130))
+                textPath.Dispose()
                 Return False
             End Try
 
             ' The path is built at the font's own em size. Its real height is set later by the
             ' scale step.
             textPath.AddString(text, textFont.FontFamily, textFont.Style, textFont.Size, New Point(0, 0), StringFormat.GenericDefault)
+            textFont.Dispose()
 
             points = New On3dPointArray
             startPoint = New On2dPoint
             curves = New List(Of OnCurve)
 
             ' Leaving here returns False and leaves resultCurves unassigned.
-            If textPath.PathPoints Is Nothing Then Exit Function
+            If textPath.PathPoints Is Nothing Then textPath.Dispose() : Exit Function
 
             Dim pointIndex As Integer
             For pointIndex = 0 To textPath.PathPoints.Length - 1
@@ -104,8 +106,14 @@ Namespace CurveTools
                             StringResources2.GetString(44492) Or _
                             textPath.PathTypes(pointIndex).ToString = _
                             StringResources2.GetString(44499) Then
-                            points.Append(points(0))
+                            points.Append(startPoint.x, startPoint.y, 0)
                             If points.Count = 2 Then
+                                If Not (pt.X = startPoint.x And pt.Y = startPoint.y) Then
+                                    Dim closeBezier As New OnBezierCurve(points)
+                                    Dim closeNurbs As New OnNurbsCurve
+                                    closeBezier.GetNurbForm(closeNurbs)
+                                    curves.Add(closeNurbs.Duplicate())
+                                End If
                                 points.Empty()
                             End If
                         End If
@@ -113,6 +121,7 @@ Namespace CurveTools
                 End Select
 
             Next
+            textPath.Dispose()
 
             textBox = New OnBoundingBox
             mirrorXform = New OnXform
