@@ -218,6 +218,7 @@ Partial Module CurveGeometryHelpers
         Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey(keyPath, False)
 
         If key IsNot Nothing Then
+            key.Close()
             Return True
         End If
 
