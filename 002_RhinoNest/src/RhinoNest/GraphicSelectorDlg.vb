@@ -183,7 +183,7 @@ Public Class GraphicSelectorDlg
             Else
                 CurrentObjList.AddRange(RhObjList(j).ObjectIds.ToArray)
             End If
-            Dim bitmap As New Bitmap(PartImages.ImageSize.Width, PartImages.ImageSize.Height)
+            Dim bitmap As Bitmap = Nothing
             DonamPreviewByUUID(PartImages.ImageSize.Width, PartImages.ImageSize.Height, CurrentObjList.ToArray, bitmap)
             ' The parameterless overload makes the color of the lower-left pixel transparent.
             bitmap.MakeTransparent()
@@ -477,13 +477,18 @@ Public Class GraphicSelectorDlg
                 Exit Sub
             End If
         Next
+        Dim lcQuantity As Integer
+        If Not Integer.TryParse(e.Label, lcQuantity) OrElse lcQuantity > CountUpDown.Maximum Then
+            e.CancelEdit = True
+            Exit Sub
+        End If
         ' Update Rhino Objects
         Dim lcSItemsNumbers As ListView.SelectedIndexCollection = PartListView.SelectedIndices
         Dim anObject As CurveGeometryHelpers.NestItem
         ' The quantity from the edited label is applied to every selected part.
         For i As Integer = 0 To lcSItemsNumbers.Count - 1
             anObject = RhObjList(lcSItemsNumbers(i))
-            anObject.Quantity = CInt(e.Label)
+            anObject.Quantity = lcQuantity
             RhObjList(lcSItemsNumbers(i)) = anObject
         Next
     End Sub
