@@ -342,8 +342,7 @@ Partial Public Class ListDlg
         area1 = Math.Abs(area1)
         area2 = Math.Abs(area2)
 
-        ' On a tie the curve branch is taken. Unlike TryBuildGroup, this does not check first that
-        ' any closed curve remains.
+        ' On a tie the curve branch is taken, provided at least one closed planar curve remains.
         If area1 > area2 Then
             Dim brepResult As ListObject = Nothing
             If TrySetBrepObject(ClosedBrep(index1), rhinoObject.Attributes.m_uuid, brepResult) Then
@@ -356,7 +355,7 @@ Partial Public Class ListDlg
                 target = brepResult
                 Return True
             End If
-        Else
+        ElseIf ClosedCurve.Count > 0 Then
             Dim curveResult As ListObject = Nothing
             If TrySetCurveObject(ClosedCurve(index2), rhinoObject.Attributes.m_uuid, curveResult) Then
                 curveResult.type = ListObjectType.instanceObject
