@@ -551,6 +551,8 @@ Partial Public Class ListDlg
         If cboolian Then
             myObject.pla = outPlane
             myObject.indexFace = index
+        Else
+            Return False
         End If
 
         myObject.renderMesh = meshOut.Duplicate()
