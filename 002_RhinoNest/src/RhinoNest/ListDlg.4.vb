@@ -151,6 +151,7 @@ Partial Public Class ListDlg
     ''' </summary>
     Private Sub CommitObjectsToDocument()
         Dim bok = RhUtil.RhinoApp().ActiveDoc().BeginUndoRecord("Prepare")
+        Try
 
         Dim preGroup = EnableCheckBox.Checked
         For i As Integer = 0 To _listObjects.Count - 1
@@ -252,7 +253,9 @@ Partial Public Class ListDlg
             Next
 
         Next
+        Finally
         Dim bok00 = RhUtil.RhinoApp().ActiveDoc().EndUndoRecord()
+        End Try
         Close()
     End Sub
 
