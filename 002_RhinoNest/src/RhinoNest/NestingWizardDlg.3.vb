@@ -104,6 +104,9 @@ Partial Public Class NestingWizardDlg
 
                         If lst.Count >= 1 Then
                             Dim mi As Boolean = RhUtil.RhinoMergeCurves(lst.ToArray(), newicurvearra)
+                            If Not mi OrElse newicurvearra Is Nothing Then
+                                Continue For
+                            End If
 
                             For z As Integer = 0 To newicurvearra.Length - 1
                                 Dim objmlar As New MRhinoCurveObject
