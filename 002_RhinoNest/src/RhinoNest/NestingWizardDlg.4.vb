@@ -93,6 +93,7 @@ Partial Public Class NestingWizardDlg
                 If crv(i).AreaMassProperties(crv(i).PointAtStart, WorldPlane.Normal, MC) Then
                     If Math.Abs(MC.Area) > Math.Abs(MConMaxArea.Area) Then
                         MConMaxArea = MC
+                        MC = New OnMassProperties
                         idx_max_area = i
                     End If
                 End If
@@ -309,7 +310,11 @@ Partial Public Class NestingWizardDlg
                     Dim objidForMove As Guid = block.ObjectIds(j)
                     'ищем в документе такой объект и копируем его
                     Dim TmpProjectBlock As MRhinoObject
-                    TmpProjectBlock = doc.LookupObject(objidForMove).DuplicateRhinoObject()
+                    Dim srcObject As MRhinoObject = doc.LookupObject(objidForMove)
+                    If srcObject Is Nothing Then
+                        Continue For
+                    End If
+                    TmpProjectBlock = srcObject.DuplicateRhinoObject()
                     If TmpProjectBlock Is Nothing Then
                         Continue For
                     End If
