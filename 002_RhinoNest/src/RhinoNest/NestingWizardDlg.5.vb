@@ -62,8 +62,7 @@ Partial Public Class NestingWizardDlg
 
             'RhinoObject exists ???
             Dim rhinoObj As MRhinoObject = RhUtil.RhinoApp.ActiveDoc.LookupObject(CurveGeometryHelpers.Parts(i).ObjectId)
-            ' Parts that are no longer in the document fall through here without being counted as
-            ' skipped.
+            ' Parts that are no longer in the document are counted as skipped.
             If Not rhinoObj Is Nothing Then
 
                 'Create new reference
@@ -121,6 +120,8 @@ Partial Public Class NestingWizardDlg
                         End If
                     End If
                 End If
+            Else
+                _currentSheet = _currentSheet + 1
             End If
         Next
 
@@ -268,13 +269,13 @@ Partial Public Class NestingWizardDlg
             NestedParts.Insert(i, ptc)
             nCtr = nCtr + 1
 
+            'Set some required information in oNest list
+            l_AllOnlyPart.Add(ptobjAdd)
+
             'Max nest thread count 2000
             If nCtr > 2000 Then
                 Exit For
             End If
-
-            'Set some required information in oNest list
-            l_AllOnlyPart.Add(ptobjAdd)
 
         Next
         Return True
