@@ -144,6 +144,21 @@ Public Class NestingWizardTests
     End Sub
 
     <Fact>
+    Public Sub APartFitsOnlyWhereATurnOfTheSheetHoldsIt()
+        ' The 12 x 12 square fits the box of the 20 x 10 sheet turned 45 degrees, not the sheet; the
+        ' bar, 18 long at 120 degrees, fits only the sheet turned 120 degrees.
+        OpenDrawing("polyline 0,0,0 12,0,0 12,12,0 0,12,0 0,0,0 name=q",
+                    "polyline 4.933,-7.544,0 -4.067,8.044,0 -4.933,7.544,0 4.067,-8.044,0 4.933,-7.544,0 name=bar")
+        Using wizard As New NestingWizardDlg()
+            Member(Of RMA.OpenNURBS.On3dPoint)(wizard, "MaxPoint").Set(20, 10, 0)
+            Dim fits = Function(name As String, orientation As RhinoNestObject.ObjectOrientation) CBool(CallPrivate(wizard, "TryFitItem",
+                New CurveGeometryHelpers.NestItem With {.ObjectId = Named(name).Attributes().m_uuid, .Orientation = orientation}))
+            Assert.False(fits("q", RhinoNestObject.ObjectOrientation.Angle45))
+            Assert.True(fits("bar", RhinoNestObject.ObjectOrientation.Angle60))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StockSheetsAreReadFromTheSheetManagersFileAndTakenFromStock()
         OpenDrawing("polyline 0,0,0 6,0,0 6,4,0 0,4,0 0,0,0 name=a")
         Dim file As String = Path.Combine(Path.GetTempPath(), "wizard-sheets.ini")

@@ -105,10 +105,9 @@ Partial Public Class NestingWizardDlg
             Case ObjectOrientation.Angle60
                 Dim rs As OnXform = New OnXform()
 
-                ' Angles accumulate here as well; each pass turns the tester on from where the
-                ' last one left it.
+                ' Each pass turns the tester on by one step from where the last one left it.
                 For i As Integer = 0 To 5
-                    rs.Rotation(60 * i * OnUtil.On_DEGREES_TO_RADIANS, New On3dVector(0, 0, 1), nestingTester1.BoundingBox().Center())
+                    rs.Rotation(60 * OnUtil.On_DEGREES_TO_RADIANS, New On3dVector(0, 0, 1), nestingTester1.BoundingBox().Center())
                     Dim rs4 As Boolean = nestingTester1.Transform(rs)
 
                     resultCntmnt = FitsInsideBounds(nestingTester1.DuplicateCurve(), objRef.Curve())
@@ -134,7 +133,7 @@ Partial Public Class NestingWizardDlg
                 Dim rs As OnXform = New OnXform()
                 For i As Integer = 0 To 11
 
-                    rs.Rotation(30 * i * OnUtil.On_DEGREES_TO_RADIANS, New On3dVector(0, 0, 1), nestingTester1.BoundingBox().Center())
+                    rs.Rotation(30 * OnUtil.On_DEGREES_TO_RADIANS, New On3dVector(0, 0, 1), nestingTester1.BoundingBox().Center())
                     Dim rs4 As Boolean = nestingTester1.Transform(rs)
                     resultCntmnt = FitsInsideBounds(nestingTester1.DuplicateCurve(), objRef.Curve())
                     If resultCntmnt = True Then
@@ -147,7 +146,7 @@ Partial Public Class NestingWizardDlg
                 Dim rs As OnXform = New OnXform()
 
                 For i As Integer = 0 To 23
-                    rs.Rotation(15 * i * OnUtil.On_DEGREES_TO_RADIANS, New On3dVector(0, 0, 1), nestingTester1.BoundingBox().Center())
+                    rs.Rotation(15 * OnUtil.On_DEGREES_TO_RADIANS, New On3dVector(0, 0, 1), nestingTester1.BoundingBox().Center())
                     Dim rs4 As Boolean = nestingTester1.Transform(rs)
                     resultCntmnt = FitsInsideBounds(nestingTester1.DuplicateCurve(), objRef.Curve())
                     If resultCntmnt = True Then
@@ -161,7 +160,7 @@ Partial Public Class NestingWizardDlg
                 ' Any orientation not listed tries whole-degree steps, up to 360 rotations each
                 ' with a duplicated curve, so it is by far the slowest case.
                 For i As Integer = 0 To 359 Step 1
-                    rs.Rotation(i * OnUtil.On_DEGREES_TO_RADIANS, New On3dVector(0, 0, 1), nestingTester1.BoundingBox().Center())
+                    rs.Rotation(1 * OnUtil.On_DEGREES_TO_RADIANS, New On3dVector(0, 0, 1), nestingTester1.BoundingBox().Center())
 
                     Dim rs3 As Boolean = nestingTester1.Transform(rs)
 
@@ -183,7 +182,7 @@ Partial Public Class NestingWizardDlg
     End Function
 
     ''' <summary>
-    ''' Compares axis-aligned extents only, not positions. A rotated rectangle's box grows: a 10 by
+    ''' Compares axis-aligned extents, then confirms with the planar containment test. A rotated rectangle's box grows: a 10 by
     ''' 10 square at 45 degrees spans about 14.14 on each axis.
     ''' </summary>
     Private Function FitsInsideBounds(ByVal boundingObject As IOnCurve, ByVal nestedObject As IOnCurve) As Boolean
@@ -199,7 +198,7 @@ Partial Public Class NestingWizardDlg
 
         ' Both axes must be strictly smaller, so equal sizes fail. For example, a 40 by 60 part
         ' against a 100 by 50 rectangle fails because 60 is not below 50.
-        If inwidthX < outwidthX And inwidthY < outwidthY Then
+        If inwidthX < outwidthX And inwidthY < outwidthY AndAlso IsCurveInside(boundingObject, nestedObject) Then
 
             Return True
         End If
