@@ -23,6 +23,8 @@ Public Class Raster2VectorIXVANORDlg
 
     Private m_fileName As String
 
+    Private m_pictureFile As String
+
     Private m_ixvanor As IXVANOR_Raster2Vector.IXVANORRaster2Vector
 
     Private m_drawCondui As Raster2VectorConduit = New Raster2VectorConduit()
@@ -83,6 +85,7 @@ Public Class Raster2VectorIXVANORDlg
 
     '镜像
     Private Sub buttonMirrorHorizontal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonMirrorHorizontal.Click
+        If String.IsNullOrEmpty(m_fileName) Then Return
         Dim result As Boolean = mirror()
         m_ixvanor.FileImage = m_fileName
         m_drawCondui.m_Mesh = m_ixvanor.MeshImage
@@ -93,6 +96,7 @@ Public Class Raster2VectorIXVANORDlg
 
     '镜像
     Private Sub buttonMirrorVertical_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonMirrorVertical.Click
+        If String.IsNullOrEmpty(m_fileName) Then Return
         Dim result As Boolean = mirrorVertical()
         m_ixvanor.FileImage = m_fileName
         m_drawCondui.m_Mesh = m_ixvanor.MeshImage
@@ -104,6 +108,7 @@ Public Class Raster2VectorIXVANORDlg
 
     '向右90旋转
     Private Sub buttonRotateToRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonRotateToRight.Click
+        If String.IsNullOrEmpty(m_fileName) Then Return
         Dim result As Boolean = rotateRight()
         m_ixvanor.FileImage = m_fileName
         m_drawCondui.m_Mesh = m_ixvanor.MeshImage
@@ -114,6 +119,7 @@ Public Class Raster2VectorIXVANORDlg
 
     '向左90旋转
     Private Sub buttonRotateToLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonRotateToLeft.Click
+        If String.IsNullOrEmpty(m_fileName) Then Return
         Dim result As Boolean = rotateLeft()
         m_ixvanor.FileImage = m_fileName
         m_drawCondui.m_Mesh = m_ixvanor.MeshImage
@@ -124,6 +130,7 @@ Public Class Raster2VectorIXVANORDlg
 
     '反色
     Private Sub buttonInvert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonInvert.Click
+        If String.IsNullOrEmpty(m_fileName) Then Return
         Dim result As Boolean = negative()
         m_ixvanor.FileImage = m_fileName
         m_drawCondui.m_Mesh = m_ixvanor.MeshImage
@@ -243,7 +250,7 @@ Public Class Raster2VectorIXVANORDlg
             m_fileName = getTMPFileName()
             bmp.Save(m_fileName, System.Drawing.Imaging.ImageFormat.Bmp)
             bmp.Dispose()
-            pictureBox1.Image = New Bitmap(m_fileName)
+            showPicture()
             buttonPreview.Checked = True
 
         End If
@@ -258,7 +265,7 @@ Public Class Raster2VectorIXVANORDlg
         m_fileName = getTMPFileName()
         temp.Save(m_fileName)
         temp.Dispose()
-        pictureBox1.Image = New Bitmap(m_fileName)
+        showPicture()
         Return True
     End Function
 
@@ -270,7 +277,7 @@ Public Class Raster2VectorIXVANORDlg
         m_fileName = getTMPFileName()
         temp.Save(m_fileName)
         temp.Dispose()
-        pictureBox1.Image = New Bitmap(m_fileName)
+        showPicture()
         Return True
     End Function
 
@@ -282,7 +289,7 @@ Public Class Raster2VectorIXVANORDlg
         m_fileName = getTMPFileName()
         temp.Save(m_fileName)
         temp.Dispose()
-        pictureBox1.Image = New Bitmap(m_fileName)
+        showPicture()
         Return True
     End Function
 
@@ -294,7 +301,7 @@ Public Class Raster2VectorIXVANORDlg
         m_fileName = getTMPFileName()
         temp.Save(m_fileName)
         temp.Dispose()
-        pictureBox1.Image = New Bitmap(m_fileName)
+        showPicture()
         Return True
     End Function
 
@@ -304,6 +311,7 @@ Public Class Raster2VectorIXVANORDlg
         ' Clone into 24bpp RGB first, because SetPixel throws on indexed formats such as 8-bit
         ' BMPs. The copy also drops any alpha channel.
         Dim temp2 As Bitmap = temp.Clone(New Rectangle(0, 0, temp.Width, temp.Height), Imaging.PixelFormat.Format24bppRgb)
+        temp.Dispose()
 
         Dim x, y As Integer
 
@@ -320,7 +328,7 @@ Public Class Raster2VectorIXVANORDlg
         temp2.Save(m_fileName)
         temp2.Dispose()
 
-        pictureBox1.Image = New Bitmap(m_fileName)
+        showPicture()
         Return True
     End Function
 
@@ -339,9 +347,28 @@ Public Class Raster2VectorIXVANORDlg
         ' This runs on the worker thread. The conduit curve list is filled later, in
         ' RunWorkerCompleted.
         m_ixvanor.Compute()
+        Me.Invoke(New MethodInvoker(AddressOf redrawActiveView))
+
+
+    End Sub
+
+    Private Sub redrawActiveView()
         RhUtil.RhinoApp().ActiveView().Redraw()
+    End Sub
 
-
+    Private Sub showPicture()
+        Dim oldImage As System.Drawing.Image = pictureBox1.Image
+        Dim oldFileName As String = m_pictureFile
+        pictureBox1.Image = New Bitmap(m_fileName)
+        m_pictureFile = m_fileName
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+        If Not String.IsNullOrEmpty(oldFileName) AndAlso oldFileName <> m_fileName Then
+            Try
+                System.IO.File.Delete(oldFileName)
+            Catch ex As System.IO.IOException
+                ' The file may still be open elsewhere; it is left in place then.
+            End Try
+        End If
     End Sub
 
     ''' <summary>
