@@ -88,7 +88,7 @@ Public Class Release
     ''' <summary>
     ''' Appends to the file. It returns True only when both the write and the close succeed.
     ''' </summary>
-    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByVal ErrInfo As String = "") As Boolean
+    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
 
         Dim bAns As Boolean = False
         Dim objReader As System.IO.StreamWriter
