@@ -99,7 +99,7 @@ Partial Public Class RemapDlg
             End If
 
 
-        Else
+        ElseIf m_objects.Count > 0 Then
             Dim mRem As remapObject
             If SetCurveObject(m_objects(bigCurve), obj1.Attributes.m_uuid, mRem) Then
                 outRemp = mRem
@@ -204,7 +204,7 @@ Partial Public Class RemapDlg
                 Return True
             End If
 
-        Else
+        ElseIf m_objects.Count > 0 Then
             Dim mRem As remapObject
             If SetCurveObject(m_objects(bigCurve), obj1.Attributes.m_uuid, mRem) Then
                 mRem.type = remapObjectType.instanceObject
@@ -426,6 +426,7 @@ Partial Public Class RemapDlg
         If index >= _remapObjects.Count Then Return False
         Dim curRemap As remapObject = _remapObjects(index)
         curRemap.Plane = Nothing
+        _remapObjects(index) = curRemap
 
         Select Case curRemap.type
 
@@ -473,7 +474,6 @@ Partial Public Class RemapDlg
     Public Function GetBiggestAreaPlaneFromSurface(ByVal justPlanar As Boolean, ByVal surface As OnSurface, ByRef outPlane As OnPlane, ByRef mesh As OnMesh) As Boolean
 
         Dim mp As OnMassProperties
-        Dim biface As IOnBrepFace
         Dim maxArea As Double = Double.MinValue
 
         mp = New OnMassProperties
@@ -514,9 +514,9 @@ Partial Public Class RemapDlg
         outPlane.SetOrigin(mp.Centroid)
 
         mesh = New OnMesh
-        If Not IsNothing(biface) Then
+        If Not IsNothing(surface) Then
 
-            biface.CreateMesh(GetMeshParameters(), mesh)
+            surface.CreateMesh(GetMeshParameters(), mesh)
 
         End If
         Return True
