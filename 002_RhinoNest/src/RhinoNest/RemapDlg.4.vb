@@ -326,9 +326,9 @@ Partial Public Class RemapDlg
         OptionsPanel.Visible = EnableRemapCheckBox.Checked
         If EnableRemapCheckBox.Checked Then
             ' Turning stepping on starts at the first part but keeps a position that is already
-            ' set.
-            If _currentIndex < 0 Then
-                _currentIndex = 0
+            ' set and still within the list. With no parts, no part is current.
+            If _currentIndex < 0 OrElse _currentIndex >= _remapObjects.Count Then
+                _currentIndex = If(_remapObjects.Count > 0, 0, -1)
             End If
             _conduit.SetIndex(_currentIndex)
             UpdateProgressDisplay()
