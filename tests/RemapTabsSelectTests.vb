@@ -97,6 +97,18 @@ Public Class RemapTabsSelectTests
     End Sub
 
     <Fact>
+    Public Sub RemapWithNoPartPickedKeepsNextOffAndNoPartCurrent()
+        OpenDrawing("polyline 0,0,0 10,0,0 name=open")
+        Using dlg As RemapDlg = Shown(New RemapDlg())
+            Click(dlg, "BrowseButton", "")
+            Assert.Equal("Number of parts= 0", dlg.InfoLabel.Text)
+            Assert.False(Wizard(dlg, "_nextButton").Enabled)
+            dlg.EnableRemapCheckBox.Checked = True
+            Assert.Equal(-1, Member(Of Integer)(dlg, "_currentIndex"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TabsByCurvesCutsAGapOnEachSideWhereTheCrossingCurveMeetsTheOutline()
         Dim doc As MRhinoDoc = OpenDrawing("polyline 0,0,0 40,0,0 40,20,0 0,20,0 0,0,0 name=outline",
                                            "polyline 20,-10,0 20,30,0 name=cross")

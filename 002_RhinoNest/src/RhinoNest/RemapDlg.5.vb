@@ -443,7 +443,7 @@ Partial Public Class RemapDlg
     Private Sub OnPageShown(sender As Object, e As EventArgs) Handles BrowseButton.Click
 
 
-        FirstPage.NextButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.True
+        FirstPage.NextButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.False
 
 
         SelectObjects()
