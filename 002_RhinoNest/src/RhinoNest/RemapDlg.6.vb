@@ -377,6 +377,11 @@ Public Class RhinoNestRemapObjNoDialog
             'if the curve in group the move all the objects in group
             If groupObject.Object(ii).Object().Attributes().GroupCount > 0 Then
                 Dim groupID As Integer = groupObject.Object(ii).Object.Attributes().TopGroup
+                If groupIDList.Contains(groupID) = True Then
+                    Continue For
+                Else
+                    groupIDList.Add(groupID)
+                End If
                 Dim rviGroup As IRhinoGroup = RhUtil.RhinoApp.ActiveDoc.m_group_table(groupID)
                 rviGroup.Members(groupList)
                 If groupList Is Nothing Then
@@ -495,7 +500,7 @@ Public Class RhinoNestRemapObjNoDialog
 
                         Dim hh1 As Boolean = RhUtil.RhinoGetTightBoundingBox(transBrepsList1.ToArray, bdBox1)
 
-                        If bdBox1.Center.z < 0.0 Then
+                        If bdBox.Center.z < 0.0 Then
                             Dim rotateXform1 As New OnXform
                             rotateXform1.Rotation(180.0 * OnUtil.On_DEGREES_TO_RADIANS, mainFacePlane.xaxis, mainFacePlane.origin)
                             transedObject = RhUtil.RhinoApp.ActiveDoc.TransformObject(objReference, rotateXform1)
