@@ -144,8 +144,8 @@ Public Class CommandTests
         Assert.True(CBool(CallPrivate(command, "ExportSheet", args)))
         Assert.Equal(2, args(3))
         Assert.Equal({"IN;", "PU0,0;", "SP1;",
-                      "PU0,0;", "PD", "0,0;", "0,0,", "100,0,", "100,100,", "0,100,", "0,0,", "0,0;",
-                      "PU0,0;", "PD", "200,0;", "200,0,", "280,0,", "240,40,", "200,0,", "200,0;"},
+                      "PU", "0,0;", "PD", "0,0,", "100,0,", "100,100,", "0,100,", "0,0,", "0,0;",
+                      "PU", "200,0;", "PD", "200,0,", "280,0,", "240,40,", "200,0,", "200,0;"},
                      File.ReadAllLines(m_folder & "\hpgl1.hpg"))
         ' A sheet number without parts fails, leaving a file with the header only.
         args = {m_folder, "hpgl", 3, 0}

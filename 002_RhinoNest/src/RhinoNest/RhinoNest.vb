@@ -60,7 +60,7 @@ Public Class RhinoNestHPGLExport
         Dim count = 0
 
         For Each rhinoObject As MRhinoObject In iterator
-            If (rhinoObject.IsSelected() > 0) Or Not rhinoObject.IsSelectable() Then
+            If (rhinoObject.IsSelected() = 0) Or Not rhinoObject.IsSelectable(True) Then
             Else
                 Dim part As New ExportItem()
                 If convertPartGeometry(rhinoObject, part) Then
@@ -227,9 +227,9 @@ Public Class RhinoNestHPGLExport
     End Function
 
     ''' <summary>
-    ''' Each part starts with the pen up at the origin. The first point is then written twice: it
-    ''' ends the PD command and starts the list of points. The last point is repeated with ";" to
-    ''' end the pen-down run. CInt rounds, so (1.0, 2.51) becomes "40,100".
+    ''' Each part starts with the pen lifted and moved to its first point. The first point is then
+    ''' written twice: it ends the PU command and starts the list of points after PD. The last point
+    ''' is repeated with ";" to end the pen-down run. CInt rounds, so (1.0, 2.51) becomes "40,100".
     ''' </summary>
     Private Function convertHPG(partToConvert As ExportItem, ByRef stringOut As String()) As Boolean
 
@@ -261,13 +261,13 @@ Public Class RhinoNestHPGLExport
 			Return False
         End If
 
-        listOut.Add("PU0,0;")
-        listOut.Add("PD")
+        listOut.Add("PU")
 
         'First point is pull-up and pull down
 
         Dim line As String = String.Format("{0},{1};", CInt(ponts(0).x / _dResolution), CInt(ponts(0).y / _dResolution))
         listOut.Add(line)
+        listOut.Add("PD")
 
         Dim line2 As String = String.Format("{0},{1},", CInt(ponts(0).x / _dResolution), CInt(ponts(0).y / _dResolution))
         listOut.Add(line2)
