@@ -217,7 +217,7 @@ Public Class RhinoNestListByObjectName
                             If BooleanAddName.Value Then
                                 _name = addNameBeforeNum
                             End If
-                            If addInputToPartName = False Then
+                            If BooleanAddName.Value = False Then
                                 addNameBeforeNum = ""
                             End If
                             _name = _name + _LayerName
@@ -251,7 +251,10 @@ Public Class RhinoNestListByObjectName
                         Dim brep As OnBrep
                         ' Starts from the active CPlane. It is replaced by the largest planar face
                         ' of the brep form when TryGetLargestPlanarFacePlane finds one.
-                        brep = New OnBrep(rhobjRef.Object().DuplicateRhinoObject().Geometry().BrepForm())
+                        Dim brepForm As OnBrep = rhobjRef.Object().DuplicateRhinoObject().Geometry().BrepForm()
+                        If Not brepForm Is Nothing Then
+                            brep = New OnBrep(brepForm)
+                        End If
 
                         If Not brep Is Nothing Then
                             CurveGeometryHelpers.TryGetLargestPlanarFacePlane(brep, normal)
