@@ -43,8 +43,10 @@ Public Class RhinoNestNameObjectsByLayerName
         Dim resultLayerOverride As String = ""
         Dim layerOverride As Boolean = True
 
-        index = CInt(CurveGeometryHelpers.ReadSetting("Index"))
-        size = CDbl(CurveGeometryHelpers.ReadSetting("Size"))
+        Dim valueIndex As String = CurveGeometryHelpers.ReadSetting("Index")
+        If Not String.IsNullOrEmpty(valueIndex) Then index = CInt(valueIndex)
+        Dim valueSize As String = CurveGeometryHelpers.ReadSetting("Size")
+        If Not String.IsNullOrEmpty(valueSize) Then size = CDbl(valueSize)
         ' A stored size of 0 becomes 1, so labels never start with zero height.
         If size = 0 Then
             size = 1
@@ -224,10 +226,9 @@ Public Class RhinoNestNameObjectsByLayerName
                             name = defaultLayerName
                         End If
 
-                        ' When the stored FilterLayer setting was off, the prefix is cleared after
-                        ' the first curve is named. Later curves get the bare layer name, and the
-                        ' Layer setting is deleted when settings are saved.
-                        If Not isInputFilterLayerOnly Then
+                        ' When the FilterLayer option is off, the prefix is cleared. Curves get the
+                        ' bare layer name, and the Layer setting is deleted when settings are saved.
+                        If Not optionToggleFilterLayer.Value Then
                             defaultLayerName = ""
                         End If
 
