@@ -179,7 +179,10 @@ Public Class CommandTests
         Assert.True(CBool(CallPrivate(command, "fncAllCurveMerge", inner, inner)))
         Assert.False(CBool(CallPrivate(command, "fncAllCurveMerge", Nothing, Nothing)))
         Dim pieces As OnCurve() = {CType(New MRhinoObjRef(Named("a")).Curve(), OnCurve), CType(New MRhinoObjRef(Named("b")).Curve(), OnCurve)}
-        Assert.True(CBool(CallPrivate(command, "fncAllCurveMerge", pieces, pieces)))
+        Dim args As Object() = {pieces, pieces}
+        Assert.True(CBool(CallPrivate(command, "fncAllCurveMerge", args)))
+        ' The two touching pieces come back as one.
+        Assert.Single(CType(args(1), OnCurve()))
     End Sub
 
     <Fact>

@@ -72,6 +72,7 @@ Public Class RhinoNestOffset
         go0.AcceptNothing(True)
         Dim rs0 As IRhinoGet.result
         Dim option_boolean, idx_list, option_boolean2, idx_outer, idx_inner As Integer
+        Dim offset_done(go.ObjectCount - 1) As Boolean
 
         Do
             go0.ClearCommandOptions()
@@ -184,10 +185,11 @@ Public Class RhinoNestOffset
 
                             Dim checkObjectMerged As Boolean = fncAllCurveMerge(objrhc, objrhc)
 
-                            For z As Integer = 0 To objrhc.Length - 1
+                            For z As Integer = 0 To If(objrhc Is Nothing, 0, objrhc.Length) - 1
                                 ' Only valid offset pieces are added to the document.
                                 If objrhc(z).IsValid Then
                                     Dim new_obj = context.m_doc.AddCurveObject(objrhc(z), attr)
+                                    If new_obj IsNot Nothing Then offset_done(i) = True
 
                                 End If
 
@@ -207,9 +209,10 @@ Public Class RhinoNestOffset
 
                             Dim checkObjectMerged As Boolean = fncAllCurveMerge(new_offset, new_offset)
 
-                            For z As Integer = 0 To new_offset.Length - 1
+                            For z As Integer = 0 To If(new_offset Is Nothing, 0, new_offset.Length) - 1
                                 If new_offset(z).IsValid Then
                                     Dim new_obj = context.m_doc.AddCurveObject(new_offset(z), attr)
+                                    If new_obj IsNot Nothing Then offset_done(i) = True
 
                                 End If
 
@@ -237,6 +240,7 @@ Public Class RhinoNestOffset
 
             Dim x As Integer
             For x = 0 To go.ObjectCount - 1
+                If Not offset_done(x) Then Continue For
                 Dim objref As MRhinoObjRef = New MRhinoObjRef(go.Object(x))
                 Dim rc2 As Boolean = RhinoApp.ActiveDoc().DeleteObject(objref)
 
@@ -253,13 +257,18 @@ Public Class RhinoNestOffset
     ''' Returns False for Nothing and True for a single curve. Otherwise it returns the result of
     ''' RhinoMergeCurves at the document's absolute tolerance.
     ''' </summary>
-    Private Function fncAllCurveMerge(ByVal _allcurves_() As OnCurve, ByVal curveMerge() As OnCurve) As Boolean
+    Private Function fncAllCurveMerge(ByVal _allcurves_() As OnCurve, ByRef curveMerge() As OnCurve) As Boolean
         If _allcurves_ Is Nothing Then Return False
         If _allcurves_.Length = 1 Then
             curveMerge = _allcurves_
             Return True
         End If
-        Return RhUtil.RhinoMergeCurves(_allcurves_, curveMerge, RhinoApp.ActiveDoc.AbsoluteTolerance)
+        Dim merged() As OnCurve = Nothing
+        If RhUtil.RhinoMergeCurves(_allcurves_, merged, RhinoApp.ActiveDoc.AbsoluteTolerance) AndAlso merged IsNot Nothing Then
+            curveMerge = merged
+            Return True
+        End If
+        Return False
 
     End Function
 
