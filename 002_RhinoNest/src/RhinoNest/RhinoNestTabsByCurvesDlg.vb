@@ -120,6 +120,7 @@ Public Class RhinoNestTabsByCurvesDlg
         hide_show_geometry(False, groups.segon)
         ' The form is hidden so the user can pick in the viewports.
         Me.Visible = False 'desapareixem el formulario para poder seleccionar las capas que faltan
+        hide_show_geometry(True, groups.primer)
         primers_items.Clear()
         FirstPreview.Image = Resources3.FONS_QUADRETS
 
@@ -174,6 +175,7 @@ Public Class RhinoNestTabsByCurvesDlg
         ' crossing curves as well.
         hide_show_geometry(False, groups.primer)
         Me.Visible = False 'desapareixem el formulario para poder seleccionar las capas que faltan
+        hide_show_geometry(True, groups.segon)
         segons_items.Clear()
         SecondPreview.Image = Resources3.FONS_QUADRETS
 
