@@ -25,7 +25,7 @@ Public Class SheetGeometry
 		Return True
 	End Function
 
-	Public Function getGeometry(objects As RMA.Rhino.IRhinoObject()) As Boolean
+	Public Function getGeometry(ByRef objects As RMA.Rhino.IRhinoObject()) As Boolean
 		objects = _Geometry.ToArray()
 		Return True
 	End Function
@@ -38,7 +38,7 @@ Public Class SheetGeometry
 	''' Returns False until a sheet is set. The base point is the minimum corner of the sheet's
 	''' bounding box.
 	''' </summary>
-	Public Function getBasePoint(point As RMA.OpenNURBS.On3dPoint) As Boolean
+	Public Function getBasePoint(ByRef point As RMA.OpenNURBS.On3dPoint) As Boolean
 
 		If _sheet Is Nothing Then
 			Return False
