@@ -77,10 +77,6 @@ Partial Public Class SliceDlg
         Dim BoundingBoxString As String
         Dim countText As String
 
-        ' Each browse starts a new combined mesh, so repeated picks replace the earlier result
-        ' instead of adding to it.
-        _combinedMesh = New OnMesh
-
         ' The dialog is hidden so the user can pick in the viewport behind it.
         Me.Visible = False
 
@@ -156,7 +152,14 @@ Partial Public Class SliceDlg
         Next
 
         ' With no usable mesh, Next stays disabled and the previous labels are left as they were.
-        If meshList.Count < 1 Then Return
+        If meshList.Count < 1 Then
+            Me.Visible = True
+            Return
+        End If
+
+        ' Each successful browse starts a new combined mesh, so repeated picks replace the earlier
+        ' result instead of adding to it.
+        _combinedMesh = New OnMesh
 
         For Each partMesh As OnMesh In meshList
             _combinedMesh.Append(partMesh)
