@@ -148,6 +148,10 @@ Partial Class SliceDlg
                     MsgBox(sliceIndex.ToString())
                 End If
                 If polylines Is Nothing Then
+                    stepXform = New OnXform()
+                    stepXform.Translation(New On3dVector(0, 0, sliceStep))
+                    basePoint.Transform(stepXform)
+                    sliceIndex += 1
                     Continue For
                 End If
                 projectionPlane = New OnPlane(basePlane)
@@ -244,10 +248,13 @@ Partial Class SliceDlg
             SetProgressValue(0)
             Me.SetProgressMaximum(sliceCurves.Count)
             sliceIndex = 0
-        Catch ex As Exception
+        Catch ex As Exception When Not TypeOf ex Is Threading.ThreadAbortException
+            _slicedObjects.Clear()
+            _conduit.setSliced(Nothing)
+            MsgBox(ex.Message)
         End Try
-        ' These steps run whether or not the loop ended early, because the Catch block ignores any
-        ' exception.
+        ' These steps run whether or not an error ended the loop early, because the Catch block
+        ' handles it. A cancel's abort is left to end the thread before them.
         SetProgressLabel("")
         Me.SetActionButtonText(CurveGeometryHelpers.GetLocalizedString(StringResources2.GetString(38019)))
         ApplyNextButtonState(True)
@@ -294,7 +301,6 @@ Partial Class SliceDlg
                 clearItem.TagTextAnnotation = Nothing
                 clearItem.TafTextCurve = Nothing
                 _slicedObjects(i) = clearItem
-                Me.Text = String.Empty
             Next
         End If
         If index > -1 Then
