@@ -33,13 +33,14 @@ Public Class UpdateDlg
         Me.SetTopLevel(False)
         Me.Hide()
 
-        Dim proc As New System.Diagnostics.Process
+        Using proc As New System.Diagnostics.Process
 
         ' Start uses shell execute by default, so a link opens with its registered handler; an
         ' empty link throws before Close runs.
         proc.StartInfo.FileName = linkDownload
 
         Dim success As Boolean = proc.Start()
+        End Using
 
         Me.Close()
 
