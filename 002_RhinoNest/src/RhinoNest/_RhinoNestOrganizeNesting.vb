@@ -362,6 +362,9 @@ Namespace RhinoNest
 
                 Dim curvetemp As OnNurbsCurve = New OnNurbsCurve()
                 Dim nurbresult As Integer = newPolylineCurveSimplify.GetNurbForm(curvetemp)
+                If nurbresult = 0 Then
+                    Continue For
+                End If
                 If curvetemp IsNot Nothing Then
                     ' The replacement keeps the original object's identity in the document, so the
                     ' selection is swapped in place.
