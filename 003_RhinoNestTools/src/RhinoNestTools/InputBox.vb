@@ -51,6 +51,7 @@ Public Class InputBox
 
     result = inputForm.ShowDialog()
     value = inputTextBox.Text
+    inputForm.Dispose()
     Return result
   End Function
 
