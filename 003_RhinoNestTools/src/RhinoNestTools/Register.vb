@@ -33,7 +33,7 @@ Public NotInheritable Class Register
       If Not EnsureLocalMachineKey() Then
         Return False
       End If
-      regKey = Registry.CurrentUser.OpenSubKey(RegistryPath, True)
+      regKey = Registry.LocalMachine.OpenSubKey(RegistryPath, True)
       If regKey IsNot Nothing Then
         regKey.SetValue(key, value)
         regKey.Close()
@@ -50,6 +50,7 @@ Public NotInheritable Class Register
     Dim result As String = String.Empty
     If regKey IsNot Nothing Then
       result = regKey.GetValue(key, String.Empty).ToString()
+      regKey.Close()
     End If
     Return result
   End Function
@@ -61,6 +62,7 @@ Public NotInheritable Class Register
       If regKey IsNot Nothing Then
         Dim value As Object = regKey.GetValue(key)
         If value Is Nothing Then
+          regKey.Close()
           Return String.Empty
         End If
         result = DirectCast(value, String)
@@ -80,6 +82,7 @@ Public NotInheritable Class Register
         Return False
       End If
     End If
+    regKey.Close()
     Return True
   End Function
 
@@ -91,6 +94,7 @@ Public NotInheritable Class Register
         Return False
       End If
     End If
+    regKey.Close()
     Return True
   End Function
 
