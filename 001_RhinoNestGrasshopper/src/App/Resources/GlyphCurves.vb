@@ -154,7 +154,7 @@ Module GlyphCurves
 
                 Select Case path.PathTypes(index)
 
-                    Case 0
+                    Case System.Drawing.Drawing2D.PathPointType.Start
 
 
                         ' A start point opens a new figure, so points left over from the previous
@@ -163,7 +163,7 @@ Module GlyphCurves
                         points.Add(New Rhino.Geometry.Point2d(pathPoint.X, pathPoint.Y))
                         startPoint = New Rhino.Geometry.Point2d(pathPoint.X, pathPoint.Y)
 
-                    Case 1
+                    Case System.Drawing.Drawing2D.PathPointType.Line
 
                         points.Add(New Rhino.Geometry.Point2d(pathPoint.X, pathPoint.Y))
 
@@ -183,7 +183,7 @@ Module GlyphCurves
                             points.Add(New Rhino.Geometry.Point2d(pathPoint.X, pathPoint.Y))
                         End If
 
-                    Case 3
+                    Case System.Drawing.Drawing2D.PathPointType.Bezier
                         points.Add(New Rhino.Geometry.Point2d(pathPoint.X, pathPoint.Y))
                         If (points.Count = 4) Then
 
@@ -243,7 +243,7 @@ Module GlyphCurves
                             points.Add(New Rhino.Geometry.Point2d(pathPoint.X, pathPoint.Y))
                         End If
 
-                        If (path.PathTypes(index) And &H80) <> 0 Then
+                        If (path.PathTypes(index) And System.Drawing.Drawing2D.PathPointType.CloseSubpath) <> 0 Then
                             points.Add(startPoint)
                             If (points.Count = 2) Then
                                 If points(0) <> points(1) Then
