@@ -44,20 +44,20 @@ Partial Public Class NestingWizardDlg
             ' At least one object; 0 sets no upper limit.
             result = CType(get1.GetObjects(1, 0), IRhinoGet.result)
 
-            ' Result 2 finishes picking, 1 returns False, 3 may update k, and 12 processes the
-            ' picked objects.
-            If (result = 2) Then
+            ' Nothing finishes picking, cancel returns False, an option may update k, and objects
+            ' are processed.
+            If (result = IRhinoGet.result.[nothing]) Then
                 Exit While
-            ElseIf (result = 1) Then
+            ElseIf (result = IRhinoGet.result.cancel) Then
                 Return False
-            ElseIf result = 3 Then
+            ElseIf result = IRhinoGet.result.[option] Then
                 ' k is the quantity applied to every object picked after it is changed, until it
                 ' is changed again.
                 If get1.Option.m_option_index = IndexOp Then
                     k = CInt(get1.Option.m_number_option_value)
                 End If
             End If
-            If (result = 12) Then
+            If (result = IRhinoGet.result.[object]) Then
                 Dim i As Integer
                 For i = 0 To get1.ObjectCount() - 1
                     Dim obj_ref As MRhinoObjRef = get1.Object(i)
