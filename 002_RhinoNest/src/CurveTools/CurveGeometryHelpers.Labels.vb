@@ -82,6 +82,8 @@ Partial Module CurveGeometryHelpers
         團試文字點.SetDot(文字點)
         ' The dot must be in the document before its attributes can be changed by reference below.
         RhUtil.RhinoApp.ActiveDoc.AddObject(團試文字點, False, False)
+        ' Like the other overload, the dot is recorded once, whether or not a layer or group is given.
+        CreatedObjects.Add(New MRhinoObjRef(團試文字點))
 
         ' 指定圖層
         Dim x_obj As MRhinoObjRef
@@ -100,9 +102,6 @@ Partial Module CurveGeometryHelpers
 
             ' 設定物件之屬性
             Dim mm_ok As Boolean = RhUtil.RhinoApp.ActiveDoc.ModifyObjectAttributes(x_obj, obj_att)
-
-            ' 加入參與實體
-            If Not 加入群組 Then CreatedObjects.Add(x_obj)
         End If
 
         ' 若要加入群組
@@ -111,9 +110,6 @@ Partial Module CurveGeometryHelpers
             add_att.AddToGroup(群組索引)
             x_obj = New MRhinoObjRef(團試文字點)
             Dim modify_ok As Boolean = RhUtil.RhinoApp.ActiveDoc.ModifyObjectAttributes(x_obj, add_att)
-            CreatedObjects.Add(x_obj)
-        ElseIf 圖層 Is Nothing Then
-            CreatedObjects.Add(New MRhinoObjRef(團試文字點))
         End If
         Return True
     End Function
