@@ -84,9 +84,8 @@ Namespace CurveTools
             Dim endShift As RMA.OpenNURBS.OnXform
             startShift = New RMA.OpenNURBS.OnXform
             endShift = New RMA.OpenNURBS.OnXform
-            ' direction is unitized before scaling, so each shift is the box diagonal length,
-            ' e.g. 50 units. Start points move past the first curve; end points move back past the base
-            ' point.
+            ' direction is unitized before scaling, so each shift is the box diagonal length, e.g. 50
+            ' units. Start points move past the first curve; end points move back past the base point.
             startShift.Translation(direction)
             direction.Reverse()
             endShift.Translation(direction)

@@ -152,7 +152,8 @@ Namespace RhinoNest
                                 If m_ShowBreps Then
                                     Dim brep As OnBrep = m_AllSlices(nCont).brep
                                     If brep IsNot Nothing Then
-                                        ' Drawn with the half-transparent orange material built in the constructor.
+                                        ' Drawn with the half-transparent orange material built in
+                                        ' the constructor.
                                         dp.DrawShadedBrep(brep, m_pMat)
                                     End If
                                 End If

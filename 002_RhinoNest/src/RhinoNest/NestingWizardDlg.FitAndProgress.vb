@@ -182,8 +182,8 @@ Partial Public Class NestingWizardDlg
     End Function
 
     ''' <summary>
-    ''' Compares axis-aligned extents, then confirms with the planar containment test. A rotated rectangle's box grows: a 10 by
-    ''' 10 square at 45 degrees spans about 14.14 on each axis.
+    ''' Compares axis-aligned extents, then confirms with the planar containment test. A rotated
+    ''' rectangle's box grows: a 10 by 10 square at 45 degrees spans about 14.14 on each axis.
     ''' </summary>
     Private Function FitsInsideBounds(ByVal boundingObject As IOnCurve, ByVal nestedObject As IOnCurve) As Boolean
         Dim outerBox As OnBoundingBox = boundingObject.BoundingBox()
