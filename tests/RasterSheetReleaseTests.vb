@@ -154,10 +154,11 @@ Public Class RasterSheetReleaseTests
             manager.SaveMenuItem.PerformClick()
             Assert.Equal({"Steel", "Wood"}, manager.SheetGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(0).Value))
 
-            ' The file now has a name, so Save writes it at once.
+            ' The file now has a name, so Save writes it at once; an emptied cell keeps its place.
             manager.SheetGrid.Rows(1).Cells(4).Value = "7"
+            manager.SheetGrid.Rows(0).Cells(3).Value = Nothing
             manager.SaveButton.PerformClick()
-            Assert.Equal("Steel;1000;500;3;10;Plate;\" & vbCrLf & "Wood;2440;1220;18;7;;\" & vbCrLf, IO.File.ReadAllText(file))
+            Assert.Equal("Steel;1000;500;;10;Plate;\" & vbCrLf & "Wood;2440;1220;18;7;;\" & vbCrLf, IO.File.ReadAllText(file))
         End Using
     End Sub
 

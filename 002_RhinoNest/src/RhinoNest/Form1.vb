@@ -13,7 +13,7 @@ Public Class Form1
     Private sheets As New List(Of Sheet)
 
     ''' <summary>
-    ''' Holds a bare file name after a load or open, or a full path after a save dialog. Nothing
+    ''' Holds a bare file name after a load, or a full path after an open or a save dialog. Nothing
     ''' makes the next save show a dialog.
     ''' </summary>
     Private currentName As String = Nothing
@@ -208,9 +208,9 @@ Public Class Form1
 
     ''' <summary>
     ''' Builds one record as "cell;cell;...;" plus the backslash that ends a record (the readers split
-    ''' the file at it) and a line break. An empty cell has a Nothing value and
-    ''' its ToString throws, so that field and its ";" are left out. For example, "Steel", empty,
-    ''' "100" gives "Steel;100;\".
+    ''' the file at it) and a line break. An empty cell has a Nothing value, which is written as an
+    ''' empty field so the later fields keep their places. For example, "Steel", empty, "100" gives
+    ''' "Steel;;100;\".
     ''' </summary>
     Private Function getCellWithValue(iRows As Integer) As String
 
@@ -222,7 +222,7 @@ Public Class Form1
         For i = 0 To Me.SheetGrid.Rows(iRows).Cells.Count - 1
 
             Try
-                value &= Me.SheetGrid.Rows(iRows).Cells(i).Value.ToString & ";"
+                value &= Me.SheetGrid.Rows(iRows).Cells(i).Value & ";"
             Catch ex As Exception
 
             End Try
@@ -329,9 +329,8 @@ Public Class Form1
 
             Me.FileLabel.Text &= IO.File.GetLastAccessTime(filePath.ToString).ToString
 
-            ' Only the name is kept, so a later save writes into the application directory, not
-            ' the folder the file came from.
-            currentName = archivo(archivo.Length - 1)
+            ' The full path is kept, so a later save writes back into the file that was opened.
+            currentName = filePath
 
 
         End If
@@ -367,7 +366,7 @@ Public Class Form1
 
             Me.FileLabel.Text &= IO.File.GetLastAccessTime(filePath.ToString).ToString
 
-            currentName = archivo(archivo.Length - 1)
+            currentName = filePath
 
 
         End If
