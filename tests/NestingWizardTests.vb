@@ -162,7 +162,7 @@ Public Class NestingWizardTests
     Public Sub StockSheetsAreReadFromTheSheetManagersFileAndTakenFromStock()
         OpenDrawing("polyline 0,0,0 6,0,0 6,4,0 0,4,0 0,0,0 name=a")
         Dim file As String = Path.Combine(Path.GetTempPath(), "wizard-sheets.ini")
-        IO.File.WriteAllText(file, "Steel;1000;500;3;10;Plate;\" & vbCrLf & "Felt;100;50;\" & vbCrLf & "Wood;2440;1220;18;4;\" & vbCrLf)
+        IO.File.WriteAllText(file, "Steel;1000;500;3;10;Plate;\" & vbCrLf & "Felt;100;50;\" & vbCrLf & "Wood;2440;1220;18;4;\" & vbCrLf & "Steel;11000;500;3;2;\" & vbCrLf)
         Using wizard As NestingWizardDlg = OpenWizard("a", "")
             ' The part is tried against the sheet size the wizard loaded last.
             wizard.SheetHeightNumeric.Value = 20
@@ -175,20 +175,31 @@ Public Class NestingWizardTests
             AnswerFileDialog(file)
             wizard.ExportButton.PerformClick()
             Dim rows = Function(list As ListView) list.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()
-            Assert.Equal({"Steel|1000x500x3|10", "Wood|2440x1220x18|4"}, rows(wizard.ResultsListView))
+            Assert.Equal({"Steel|1000x500x3|10", "Wood|2440x1220x18|4", "Steel|11000x500x3|2"}, rows(wizard.ResultsListView))
             Assert.Equal("Plate", wizard.ResultsListView.Items(0).ToolTipText)
 
-            ' Three Steel sheets go to the nesting: the stock row keeps 7.
+            ' A sheet whose size text holds another's keeps its own row, there and back.
+            wizard.ResultsListView.Items(2).Selected = True
+            wizard.GapNumeric.Value = 1
+            wizard.NextButton.PerformClick()
+            wizard.ResultsListView.Items(2).Selected = False
             wizard.ResultsListView.Items(0).Selected = True
             wizard.GapNumeric.Value = 3
             wizard.NextButton.PerformClick()
+            Assert.Equal({"Steel|11000x500x3|1", "Steel|1000x500x3|3"}, rows(wizard.PartsListView))
+            wizard.PartsListView.Items(0).Selected = True
+            wizard.PartsListView.Items(1).Selected = False
+            wizard.PreviousButton.PerformClick()
+            Assert.Equal("2", wizard.ResultsListView.Items(2).SubItems(2).Text)
+
+            ' Three Steel sheets go to the nesting: the stock row keeps 7.
             Assert.Equal({"Steel|1000x500x3|3"}, rows(wizard.PartsListView))
             Assert.Equal("7", wizard.ResultsListView.Items(0).SubItems(2).Text)
             ClickNext(wizard)
             ClickNext(wizard)
             StartAndWait(wizard)
             ' The refused nesting still used one sheet, which comes off the stock.
-            Assert.Equal({"Steel 9", "Wood 4"}, Member(Of List(Of Sheet))(wizard, "StockSheets").Select(Function(s) s.getMaterial() & " " & s.getStock()))
+            Assert.Equal({"Steel 9", "Wood 4", "Steel 2"}, Member(Of List(Of Sheet))(wizard, "StockSheets").Select(Function(s) s.getMaterial() & " " & s.getStock()))
         End Using
     End Sub
 End Class

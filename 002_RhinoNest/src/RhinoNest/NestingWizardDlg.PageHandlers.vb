@@ -336,12 +336,12 @@ Partial Public Class NestingWizardDlg
     ''' </summary>
     Private Function FindSheetForItem(listViewItem As ListViewItem) As Sheet
         Dim slectItem As Sheet = Nothing
-        ' The match is by substring on material and size, and the last match wins. PlacedSheets is
+        ' The match is on equal material and size, and the last match wins. PlacedSheets is
         ' searched first so that the live placed instance is returned.
         For i As Integer = 0 To PlacedSheets.Count - 1
 
-            If PlacedSheets(i).getMaterial().Contains(listViewItem.SubItems(0).Text) _
-                And PlacedSheets(i).sizeToString().Contains(listViewItem.SubItems(1).Text) Then
+            If PlacedSheets(i).getMaterial() = listViewItem.SubItems(0).Text _
+                And PlacedSheets(i).sizeToString() = listViewItem.SubItems(1).Text Then
 
                 slectItem = PlacedSheets(i)
 
@@ -355,8 +355,8 @@ Partial Public Class NestingWizardDlg
 
         For i As Integer = 0 To StockSheets.Count - 1
 
-            If StockSheets(i).getMaterial().Contains(listViewItem.SubItems(0).Text) _
-                And StockSheets(i).sizeToString().Contains(listViewItem.SubItems(1).Text) Then
+            If StockSheets(i).getMaterial() = listViewItem.SubItems(0).Text _
+                And StockSheets(i).sizeToString() = listViewItem.SubItems(1).Text Then
 
                 ' If the sheet is not yet placed, a clone of the stock sheet is used. Its stock is
                 ' set from the row's count and it is not added to any list here. Returns Nothing
@@ -379,10 +379,9 @@ Partial Public Class NestingWizardDlg
     Private Function FindInStockList(item As ListViewItem) As ListViewItem
 
         For i As Integer = 0 To ResultsListView.Items.Count - 1
-            ' Returns the first row whose texts contain the given item's material and size. A
-            ' shorter size text that is contained in a longer one also matches.
-            If ResultsListView.Items(i).SubItems(0).Text.Contains(item.SubItems(0).Text) _
-            And ResultsListView.Items(i).SubItems(1).Text.Contains(item.SubItems(1).Text) Then
+            ' Returns the first row with the given item's material and size.
+            If ResultsListView.Items(i).SubItems(0).Text = item.SubItems(0).Text _
+            And ResultsListView.Items(i).SubItems(1).Text = item.SubItems(1).Text Then
                 Return ResultsListView.Items(i)
             End If
         Next
@@ -393,8 +392,8 @@ Partial Public Class NestingWizardDlg
     Private Function FindInNestList(item As ListViewItem) As ListViewItem
 
         For i As Integer = 0 To PartsListView.Items.Count - 1
-            If PartsListView.Items(i).SubItems(0).Text.Contains(item.SubItems(0).Text) _
-            And PartsListView.Items(i).SubItems(1).Text.Contains(item.SubItems(1).Text) Then
+            If PartsListView.Items(i).SubItems(0).Text = item.SubItems(0).Text _
+            And PartsListView.Items(i).SubItems(1).Text = item.SubItems(1).Text Then
                 Return PartsListView.Items(i)
             End If
         Next
