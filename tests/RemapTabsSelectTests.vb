@@ -191,7 +191,8 @@ Public Class RemapTabsSelectTests
                                    End Sub
             timer.Start()
             TakeOutput()
-            Member(Of Button)(dlg, "ButtonPrint").PerformClick()
+            ' The button the dialog labels Print.
+            dlg.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Print").PerformClick()
             Assert.Equal("Print", printDialog)
             ' One unit around both parts of sheet 1.
             Assert.Contains("Print area 4.5,4,0 .. 51,26,0", TakeOutput())

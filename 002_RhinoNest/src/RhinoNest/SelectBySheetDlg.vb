@@ -35,7 +35,7 @@ Public Class SelectBySheetDlg
         ' This prefix is shared by Load, SelectParts and ButtonPrint_Click. The item text format
         ' must stay prefix + number for the parse back to work.
         strSheet = CurveGeometryHelpers.GetLocalizedString(My.Resources.gsFullSheet) + My.Resources.gsValue
-        Button2.Text = CurveGeometryHelpers.GetLocalizedString(My.Resources.gsPrint)
+        ButtonPrint.Text = CurveGeometryHelpers.GetLocalizedString(My.Resources.gsPrint)
 
         If Not NestNumberGleaner(pListOfInts) Then
             Me.Close()
