@@ -198,9 +198,13 @@ Public Class RhinoNestRemapObj
                 Dim temp_plane As New OnPlane
                 Dim objRefs As MRhinoObject() = Nothing
 
-                ' Unlike the curve branch, groups are not recorded here.
+                ' As in the curve branch, a group is laid out once, by its first selected brep.
                 If go.Object(i).Object().Attributes().GroupCount() > 0 Then
                     Dim grp_index As Integer = go.Object(i).Object().Attributes().TopGroup()
+                    If groups_index.Contains(grp_index) Then
+                        Continue For
+                    End If
+                    groups_index.Add(grp_index)
                     RhUtil.RhinoApp().ActiveDoc().m_group_table(grp_index).Members(objRefs)
 
                     If objRefs Is Nothing Then
@@ -276,7 +280,8 @@ Public Class RhinoNestRemapObj
                         obj_list1.Add(rect_objRef)
                         Dim bGetTightBoundingBox1 As Boolean = RhUtil.RhinoGetTightBoundingBox(obj_list1.ToArray(), bBox1)
                         ' The selected brep is flattened, flipped and placed the same way as an
-                        ' ungrouped one. xform2 is kept so the members get the identical move.
+                        ' ungrouped one. xform2 is kept so the members get the identical move, and
+                        ' bBox1 so they get the same flip.
                         If bBox1.Center().z < 0.0 Then 'reverse z
                             Dim xform_rotate As New OnXform
                             xform_rotate.Rotation(180.0 * OnUtil.On_DEGREES_TO_RADIANS, temp_plane.xaxis, temp_plane.origin)
@@ -318,7 +323,7 @@ Public Class RhinoNestRemapObj
                             Dim obj_list01 As New List(Of MRhinoObject)
                             obj_list01.Add(rect_objRef)
                             Dim bGetTightBoundingBox01 As Boolean = RhUtil.RhinoGetTightBoundingBox(obj_list01.ToArray(), bBox01)
-                            If bBox01.Center().z < 0.0 Then 'reverse z
+                            If bBox1.Center().z < 0.0 Then 'reverse z
                                 Dim xform_rotate1 As New OnXform
                                 xform_rotate1.Rotation(180.0 * OnUtil.On_DEGREES_TO_RADIANS, temp_plane.xaxis, temp_plane.origin)
                                 rect_objRef = RhUtil.RhinoApp().ActiveDoc().TransformObject(obj_ref01, xform_rotate1)
