@@ -46,6 +46,7 @@ Public Class RhinoNestOffset
         options(2) = New MRhinoCommandOptionValue("1.27mm")
         options(3) = New MRhinoCommandOptionValue("1.32mm")
         options(4) = New MRhinoCommandOptionValue("1.52mm")
+        Dim presets() As Double = {0, 1.22, 1.27, 1.32, 1.52}
 
         go = New MRhinoGetObject()
 
@@ -97,9 +98,14 @@ Public Class RhinoNestOffset
                 Dim opt As RMA.Rhino.IRhinoCommandOption = go0.Option()
                 Dim idx_option As Integer = opt.m_option_index
 
-                ' A preset change only re-shows the prompt with the new index current.
+                ' A preset other than Value sets both distances, then re-shows the prompt with the
+                ' new index current.
                 If idx_option = idx_list Then
                     m_list_index = opt.m_list_option_current
+                    If m_list_index > 0 Then
+                        go2.Value = presets(m_list_index)
+                        go3.Value = presets(m_list_index)
+                    End If
 
                     Continue Do
                 End If
@@ -178,10 +184,9 @@ Public Class RhinoNestOffset
                         If go3.Value > 0 Then
 
                             ' The side point lies one unit along the negative of that vector, and
-                            ' the plane normal is passed unchanged. m_list_index goes straight in
-                            ' as the corner-style argument, so reordering the options array
-                            ' changes the corner style applied.
-                            Dim idx_intype As Integer = RhUtil.RhinoOffsetCurve(curve, go3.Value, interval_cur_offset - direction_switch, Myplane.Normal, m_list_index, RhinoApp.ActiveDoc.AbsoluteTolerance, objrhc)
+                            ' the plane normal is passed unchanged. Both sides take sharp corners
+                            ' (corner style 1).
+                            Dim idx_intype As Integer = RhUtil.RhinoOffsetCurve(curve, go3.Value, interval_cur_offset - direction_switch, Myplane.Normal, 1, RhinoApp.ActiveDoc.AbsoluteTolerance, objrhc)
 
                             Dim checkObjectMerged As Boolean = fncAllCurveMerge(objrhc, objrhc)
 
@@ -205,7 +210,7 @@ Public Class RhinoNestOffset
                         If go2.Value > 0 Then
                             ' This side point lies on the opposite side from the inner one, scaled
                             ' by the outer distance, and the normal is reversed.
-                            RhUtil.RhinoOffsetCurve(curve, go2.Value, interval_cur_offset + direction_switch * go2.Value, tan_plane, m_list_index, RhinoApp.ActiveDoc.AbsoluteTolerance, new_offset)
+                            RhUtil.RhinoOffsetCurve(curve, go2.Value, interval_cur_offset + direction_switch * go2.Value, tan_plane, 1, RhinoApp.ActiveDoc.AbsoluteTolerance, new_offset)
 
                             Dim checkObjectMerged As Boolean = fncAllCurveMerge(new_offset, new_offset)
 
